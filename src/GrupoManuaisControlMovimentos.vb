@@ -1,8 +1,8 @@
 Imports Gizmox.WebGUI.Forms
-Imports MilaLia.Core.Extensions.Collections
+Imports InovarMais.Core.Extensions.Collections
 
 Public Class GrupoManuaisControlMovimentos
-    Inherits MilaLia.Core.Web.UserControlBase
+    Inherits InovarMais.Core.Web.UserControlBase
 
     Public Sub PopulateForm(ByVal IdManual As Integer, ByVal Lista As List(Of Models.Manual), _
                             ByVal DicEscolas As Dictionary(Of Integer, String), ByVal DicAnosEscolares As Dictionary(Of Integer, String), _
@@ -70,7 +70,7 @@ Public Class GrupoManuaisControlMovimentos
 
             itemLv_mov.ToolTipText = Manual.Titulo & vbNewLine & Manual.Disciplina & vbNewLine & nomeEscola
 
-            MilaLia.Core.Web.Style.Styler.ForceApply(btn_Reg)
+            InovarMais.Core.Web.Style.Styler.ForceApply(btn_Reg)
             itemLv_mov.Tag = Manual
             itemLv_mov.ForeColor = Drawing.Color.DimGray
             itemLv_mov.Font = New Drawing.Font(Me.Font, Drawing.FontStyle.Regular)

@@ -1,7 +1,7 @@
 Imports System
 Imports System.Web
-Imports MilaLia.Core
-Imports MilaLia.Core.Web
+Imports InovarMais.Core
+Imports InovarMais.Core.Web
 
 Public Class JAjudaImportarManuais
     Inherits FormBase

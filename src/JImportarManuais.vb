@@ -1,13 +1,13 @@
 Imports System.Drawing
 Imports Gizmox.WebGUI.Forms
-Imports LorroTix
-Imports MilaLia.Core.Web
-Imports MilaLia.Core.Web.Utilities.FileHandlers
-Imports MilaLia.Core.Utils
+Imports InovarDal
+Imports InovarMais.Core.Web
+Imports InovarMais.Core.Web.Utilities.FileHandlers
+Imports InovarMais.Core.Utils
 
 
 Partial Public Class JImportarManuais
-    Inherits MilaLia.Core.Web.FormBase
+    Inherits InovarMais.Core.Web.FormBase
     Dim sManuais As New Services.ManuaisGeral
     Public lst As New List(Of Models.Manual)
     Public DTTipos As New DataTable

@@ -1,7 +1,6 @@
 Imports ManuaisEscolares.Models
 Imports ManuaisEscolares.Services
-Imports System.Data.SqlDbType
-Imports MilaLia.Core.Web
+Imports InovarMais.Core.Web
 Imports ManageExcel
 Imports Gizmox.WebGUI.Forms
 

@@ -4,8 +4,8 @@ Imports Gizmox.WebGUI.Common
 Imports Gizmox.WebGUI.Common.Interfaces
 Imports Gizmox.WebGUI.Forms
 Imports System.Drawing
-Imports MilaLia.Core.Exceptions
-Imports MilaLia.Core.Web
+Imports InovarMais.Core.Exceptions
+Imports InovarMais.Core.Web
 Imports ManuaisEscolares.Models
 Imports System.Collections.Generic
 #End Region

@@ -1,8 +1,8 @@
 Imports System.Drawing
 Imports Gizmox.WebGUI.Forms
-Imports MilaLia.Core.Web
-Imports MilaLia.Core
-Imports MilaLia.Core.Extensions.Collections
+Imports InovarMais.Core.Web
+Imports InovarMais.Core
+Imports InovarMais.Core.Extensions.Collections
 Imports BriteRix
 
 ''' <summary>
@@ -10,7 +10,7 @@ Imports BriteRix
 ''' running balance and totals.
 ''' </summary>
 Public Class MovimentosStockManuais
-    Inherits MilaLia.Core.Web.UserControlBase
+    Inherits InovarMais.Core.Web.UserControlBase
 
     Dim inicio As Boolean
 

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports MilaLia.Core.Extensions
+Imports InovarMais.Core.Extensions
 
 Public Class MyMsg
 

@@ -1,7 +1,7 @@
 Imports ManuaisEscolares.Models
 
 Public Class SubTabManuais
-    Inherits MilaLia.Core.Web.UserControlBase
+    Inherits InovarMais.Core.Web.UserControlBase
 
     Public loadedMan As Boolean = False
     Public loadedStock As Boolean = False

@@ -2,15 +2,15 @@ Imports Excel
 Imports System.Linq
 
 
-Imports GalmelioMais.Core.Web
-Imports GalmelioMais.Core.Extensions
-Imports GalmelioMais.Core.Extensions.Collections
-Imports GalmelioMais.Core.Shared
+Imports InovarMais.Core.Web
+Imports InovarMais.Core.Extensions
+Imports InovarMais.Core.Extensions.Collections
+Imports InovarMais.Core.Shared
 Imports ManuaisEscolares.Models
 
 Public Class TabManuaisEscolares
 
-    Inherits GalmelioMais.Core.Web.UserControlBase
+    Inherits InovarMais.Core.Web.UserControlBase
 
 
 #Region "Variaveis"
@@ -22,8 +22,8 @@ Public Class TabManuaisEscolares
     Dim dcSectores As New Dictionary(Of String, String)
     Dim dcFornecedores As New Dictionary(Of Integer, String)
     Dim dicAbreviaturasSetores As New Dictionary(Of Integer, String)
-    Dim DTEscolas As DataTable
-    Dim DTTAnosEscolares As DataTable
+    Friend DTEscolas As DataTable
+    Friend DTTAnosEscolares As DataTable
     Dim DTProcAtivos As DataTable
 
     Dim LManuais As New List(Of Manual)
@@ -385,7 +385,7 @@ Public Class TabManuaisEscolares
 
         ED.PopulateForm(Me.DadosInfoJan.Prog, NovoMan, DTTAnosEscolares, DTEscolas, _
                         DadosInfoJan.AnoLetivo, DadosInfoJan.AnoEconomico, DadosInfoJan.AnoLetivoTexto, _
-                        DadosInfoJan.IP, DadosInfoJan.Username, DadosInfoJan.TipoUtilizadorProgramaGalmelio)
+                        DadosInfoJan.IP, DadosInfoJan.Username, DadosInfoJan.TipoUtilizadorProgramaInovar)
         AddHandler ED.GravouDados, AddressOf EditarManClosed
         ED.ShowDialog()
     End Sub
@@ -692,7 +692,7 @@ Public Class TabManuaisEscolares
 
         ED.PopulateForm(DadosInfoJan.Prog, Manual, DTTAnosEscolares, DTEscolas, _
                        DadosInfoJan.AnoLetivo, DadosInfoJan.AnoEconomico, DadosInfoJan.AnoLetivoTexto, _
-                       DadosInfoJan.IP, DadosInfoJan.Username, DadosInfoJan.TipoUtilizadorProgramaGalmelio)
+                       DadosInfoJan.IP, DadosInfoJan.Username, DadosInfoJan.TipoUtilizadorProgramaInovar)
         AddHandler ED.GravouDados, AddressOf EditarManClosed
         ED.ShowDialog()
         Return True

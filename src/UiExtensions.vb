@@ -180,7 +180,7 @@ Public Module UiExtensions
     End Function
 
     <Extension()>
-    Function TryCastObjectPanelTo(Of T As Control)(item As ListViewItem) As T
+    Function TryCastObjectPanelTo(Of T As {Class, Control})(item As ListViewItem) As T
         Dim listitem = TryCast(item, ListViewPanelItem)
         If listitem Is Nothing Then Return Nothing
         Return TryCast(listitem.Panel, T)

@@ -167,7 +167,7 @@ Public Class ManuaisAgrupados
         If DcIdsTotaisStock Is Nothing Then Exit Sub
 
         For Each itm As Manual In Me.Manuais
-            itm.Stock = MilaLia.Core.Extensions.Collections.Dictionaries.Try(DcIdsTotaisStock, itm.ID_ManualEscolarAnoLetivo, 0)
+            itm.Stock = InovarMais.Core.Extensions.Collections.Dictionaries.Try(DcIdsTotaisStock, itm.ID_ManualEscolarAnoLetivo, 0)
         Next
 
     End Sub
@@ -268,7 +268,7 @@ Public Class ManuaisAgrupados
             If DcIdsTotaisStock Is Nothing Then Exit Sub
 
             For Each itm As Manual In Me.ListaManuais
-                itm.Stock = MilaLia.Core.Extensions.Collections.Dictionaries.Try(DcIdsTotaisStock, itm.ID_ManualEscolarAnoLetivo, 0)
+                itm.Stock = InovarMais.Core.Extensions.Collections.Dictionaries.Try(DcIdsTotaisStock, itm.ID_ManualEscolarAnoLetivo, 0)
             Next
 
         End Sub

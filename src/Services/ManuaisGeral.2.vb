@@ -1,8 +1,8 @@
 Imports ManuaisEscolares.Models
-Imports GalmelioMais.Core
-Imports GalmelioMais.Core.[Shared]
-Imports GalmelioMais.Core.Extensions.Data
-Imports GalmelioDal.DALSASE
+Imports InovarMais.Core
+Imports InovarMais.Core.[Shared]
+Imports InovarMais.Core.Extensions.Data
+Imports InovarDal.DALSASE
 
 Namespace Services
 
@@ -175,7 +175,7 @@ Namespace Services
 
                 Dim ManIgual As Manual = LstManIguais(i)
 
-                Dim LstManAlunos = r.FindAll(Function(F) F.ID_ManualEscolarAnoLetivo = ManIgual.ID_ManualEscolarAnoLetivo)
+                Dim LstManAlunos = r.FindAll(Function(F) F.FK_ManualEscolarAnoLetivo = ManIgual.ID_ManualEscolarAnoLetivo)
 
                 dicRes.AddRange(LstManAlunos)
             Next
@@ -192,9 +192,9 @@ Namespace Services
 
             For Each man As Models.Manual In LstMan
 
-                ' Books count as equal when Codigo, Descricao and PVP all match. The match
+                ' Books count as equal when Codigo, ISBN and school all match. The match
                 ' includes man itself, so every key gets at least its own records.
-                Dim LstSameMan = LstMan.FindAll(Function(F) F.Codigo = man.Codigo AndAlso F.Descricao = man.Descricao AndAlso F.PVP = man.PVP)
+                Dim LstSameMan = LstMan.FindAll(Function(F) F.Codigo = man.Codigo AndAlso F.ISBN = man.ISBN AndAlso F.IDEscola = man.IDEscola)
 
 
                 For h = 0 To LstSameMan.Count - 1

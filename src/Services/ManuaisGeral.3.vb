@@ -15,7 +15,7 @@ Partial Public Class ManuaisGeral
     ''' buckets keyed by date. A loan can appear twice: once on its loan date and once on its return
     ''' date.
     ''' </summary>
-    Public Function GetManuaisStock(Manual As Models.Manual) As Dictionary(Of DateTime, List(Of Models.InfoManuaisStock))
+    Public Function DevMovimentos(Manual As Models.Manual) As Dictionary(Of DateTime, List(Of Models.InfoManuaisStock))
 
         Dim ldados As New List(Of Models.InfoManuaisStock)
         Dim dataMinimo As New DateTime(1900, 1, 1)
@@ -24,7 +24,7 @@ Partial Public Class ManuaisGeral
         'Devolve todos os Alunos com estes Manuais mas queremos saber os alunos de cada turma
 
         Dim lalunos As List(Of Integer) = dadosmanuaisalunos.Select(Function(f) f.FK_Aluno).Distinct.ToList
-        Dim Dic_Alunos As Dictionary(Of Integer, String) = GetAlunosComEstesManuais(lalunos)
+        Dim Dic_Alunos As Dictionary(Of Integer, String) = GetDicNomeAlunosPorCandidaturas(lalunos)
 
         If dadosmanuaisalunos.Count > 0 Then
             For Each dadosmanuais In dadosmanuaisalunos
@@ -53,7 +53,7 @@ Partial Public Class ManuaisGeral
         ' records are used.
         If dmovmanuais IsNot Nothing Then
             ' Distinct stops the same register row from being loaded, and counted, twice.
-            Dim lidsMovimentos As List(Of Integer) = dmovmanuais.Select(Function(f) f.PK).Distinct.ToList
+            Dim lidsMovimentos As List(Of Integer) = dmovmanuais.Select(Function(f) f.FK_ManualEscolarAnoLetivo).Distinct.ToList
 
             Dim ldadosMovimentos As List(Of Models.InfoManuaisStock) = DevListaMovimentosEntradasSaidasMan(lidsMovimentos)
             ldados.AddRange(ldadosMovimentos)
@@ -132,6 +132,18 @@ Partial Public Class ManuaisGeral
     End Function
 
     ''' <summary>
+    ''' Stock of every textbook-year record, by its id: its entries less its exits and its loans not
+    ''' yet returned, as DevMovimentos counts them.
+    ''' </summary>
+    Public Function GetQtStockManuais() As Dictionary(Of Integer, Integer)
+        Dim d As New Dictionary(Of Integer, Integer)
+        For Each Manual As Models.Manual In GetManuaisEscolares(New List(Of Integer))
+            d(Manual.ID_ManualEscolarAnoLetivo) = CInt(DevMovimentos(Manual).Sum(Function(x) x.Value.Sum(Function(y) y.QtEntrada - y.QtSaida)))
+        Next
+        Return d
+    End Function
+
+    ''' <summary>
     ''' Lista os registos de entrada ou saida de manuais
     ''' </summary>
     Public Function ListarRegEntradasSaidasMan() As List(Of Models.RegEntradaSaidaMan)
@@ -144,7 +156,7 @@ Partial Public Class ManuaisGeral
             Dim Pk As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Pk_RegistoManualEntradaSaida, 0)
             Dim Letivo As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo, 0)
             ' 1900-01-01 is the default for a missing date, matching the sentinel that
-            ' GetManuaisStock uses.
+            ' DevMovimentos uses.
             Dim dtMov As DateTime = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.DataMovimento, New DateTime(1900, 1, 1))
             Dim TypeMov As String = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.TipoMovimento, "")
             Dim qt As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Quantidade, 0)
@@ -300,14 +312,13 @@ Partial Public Class ManuaisGeral
             Return lresult
         End If
 
-        ' A match has the same Profissional flag, area, trainee type, reference year and subject,
-        ' is active, and is not the manual itself.
+        ' A match is the same textbook (ISBN, reference year, subject, Profissional flag) at the same
+        ' school, active, the manual itself included.
         lresult = lmanuais.FindAll(Function(f) f.Profissional = manual.Profissional And
-                                       f.Area.Pk = manual.Area.Pk And
-                                       f.TipoFormando.IdTipoFormando = manual.TipoFormando.IdTipoFormando And
-                                       f.AnoRef.Pk = manual.AnoRef.Pk And
-                                       f.ID_ManualEscolarAnoLetivo <> PK_ManualEscolarAnoLetivo _
-                              And f.Disciplina.Pk = manual.Disciplina.Pk And f.Activo = True)
+                                       f.IDEscola = manual.IDEscola And
+                                       f.ISBN = manual.ISBN And
+                                       f.Fk_AnoEscolarRef = manual.Fk_AnoEscolarRef _
+                              And f.Disciplina = manual.Disciplina And f.Ativo = True)
 
         Return lresult
 

@@ -1,8 +1,8 @@
 Imports ManuaisEscolares.Models
-Imports MilaLia.Core.Extensions
-Imports MilaLia.Core
-Imports MilaLia.Core.[Shared]
-Imports LorroTix.DALIDENT
+Imports InovarMais.Core.Extensions
+Imports InovarMais.Core
+Imports InovarMais.Core.[Shared]
+Imports InovarDal.DALIDENT
 Imports System.Data
 Imports Excel
 Namespace Services
@@ -21,9 +21,9 @@ Namespace Services
             ' obter a lista dos alunos que estão nesta listagem de manuais
 
             Dim SQL As String
-            SQL = LorroTix.DALSASE.DB.Select(LorroTix.DALSASE.Candidatura.Columns.Fk_Aluno, LorroTix.DALSASE.Candidatura.Columns.Fk_Turma, LorroTix.DALSASE.Candidatura.Columns.MatriculaInovarAlunos, LorroTix.DALSASE.Candidatura.Columns.MatriculaInovarProfissional) _
-                             .From(LorroTix.DALSASE.ManualEscolarAluno.Schema) _
-                        .InnerJoin(LorroTix.DALSASE.Candidatura.Pk_CandidaturaColumn, LorroTix.DALSASE.ManualEscolarAluno.Fk_CandidaturaColumn).BuildSqlStatement
+            SQL = InovarDal.DALSASE.DB.Select(InovarDal.DALSASE.Candidatura.Columns.Fk_Aluno, InovarDal.DALSASE.Candidatura.Columns.Fk_Turma, InovarDal.DALSASE.Candidatura.Columns.MatriculaInovarAlunos, InovarDal.DALSASE.Candidatura.Columns.MatriculaInovarProfissional) _
+                             .From(InovarDal.DALSASE.ManualEscolarAluno.Schema) _
+                        .InnerJoin(InovarDal.DALSASE.Candidatura.Pk_CandidaturaColumn, InovarDal.DALSASE.ManualEscolarAluno.Fk_CandidaturaColumn).BuildSqlStatement
 
             ' An empty list returns an empty dictionary before the query runs, because an IN
             ' clause with no values would not be valid SQL.
@@ -31,13 +31,13 @@ Namespace Services
                 Return dic
             End If
 
-            SQL &= " Where " & LorroTix.DALSASE.ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo & " in " & Utils.BuildIN(LidsManualEscolarAnoLetivo)
-            dt = MilaLia.Core.SQL.Q(BdItem.SASE, SQL)
+            SQL &= " Where " & InovarDal.DALSASE.ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo & " in " & Utils.BuildIN(LidsManualEscolarAnoLetivo)
+            dt = InovarMais.Core.SQL.Q(BdItem.SASE, SQL)
 
             Dim ListaAlunos As New List(Of Integer)
             If (dt.Rows.Count > 0) Then
                 For Each r As DataRow In dt.Rows
-                    Dim IdAluno As Integer = r.Try(LorroTix.DALSASE.Candidatura.Columns.Fk_Aluno)
+                    Dim IdAluno As Integer = r.Try(InovarDal.DALSASE.Candidatura.Columns.Fk_Aluno)
                     ' A student linked to several of the listed textbooks appears once per
                     ' textbook, so repeats are skipped while first-seen order is kept. For
                     ' example, rows for students 5, 7, 5 give the list 5, 7.
@@ -56,7 +56,7 @@ Namespace Services
             ' distinct before the students are fetched.
             Dim Lmanuais As List(Of Manual) = ProcuraManuaisIguais(IdManualEscolarAnoLetivo)
             Dim list As List(Of Integer) = (From p In Lmanuais
-                                           Select IdManual = p.IdManualEscolarAnoLetivo).Distinct().ToList()
+                                           Select IdManual = p.ID_ManualEscolarAnoLetivo).Distinct().ToList()
             Dim dic As Dictionary(Of Integer, String) = GetAlunosComEstesManuais(list)
             Return dic
         End Function
@@ -68,7 +68,7 @@ Namespace Services
         Function DevDadosAlunosComEsteManual(ByVal IdManualEscolarAnoLetivo As Integer) As Dictionary(Of Integer, DadosAluno)
             Dim Lmanuais As List(Of Manual) = ProcuraManuaisIguais(IdManualEscolarAnoLetivo)
             Dim list As List(Of Integer) = (From p In Lmanuais
-                                           Select IdManual = p.IdManualEscolarAnoLetivo).Distinct().ToList()
+                                           Select IdManual = p.ID_ManualEscolarAnoLetivo).Distinct().ToList()
             Dim dic As Dictionary(Of Integer, DadosAluno) = GetDadosAlunosComEstesManuais(list)
             Return dic
         End Function
@@ -102,11 +102,11 @@ Namespace Services
         ''' </summary>
         Function ExisteRegistoManualDataN(ByVal Data As Date, ByVal tipoMov As String, ByVal ID_ManualEscolarAnoLetivo As Integer) As Boolean
             Dim dt As DataTable
-            dt = LorroTix.DALSASE.DB.Select(LorroTix.DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo) _
-                    .From(LorroTix.DALSASE.RegistoManualEntradaSaida.Schema) _
-                    .Where(LorroTix.DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo).IsEqualTo(ID_ManualEscolarAnoLetivo) _
-                    .And(LorroTix.DALSASE.RegistoManualEntradaSaida.Columns.DataMovimento).IsEqualTo(Data) _
-                    .And(LorroTix.DALSASE.RegistoManualEntradaSaida.Columns.TipoMovimento).IsEqualTo(tipoMov).ExecuteDataSet.Tables(0)
+            dt = InovarDal.DALSASE.DB.Select(InovarDal.DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo) _
+                    .From(InovarDal.DALSASE.RegistoManualEntradaSaida.Schema) _
+                    .Where(InovarDal.DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo).IsEqualTo(ID_ManualEscolarAnoLetivo) _
+                    .And(InovarDal.DALSASE.RegistoManualEntradaSaida.Columns.DataMovimento).IsEqualTo(Data) _
+                    .And(InovarDal.DALSASE.RegistoManualEntradaSaida.Columns.TipoMovimento).IsEqualTo(tipoMov).ExecuteDataSet.Tables(0)
             Return dt.Rows.Count > 0
 
         End Function
@@ -115,9 +115,9 @@ Namespace Services
         ''' Saves one stock entry or exit movement. It does not check for an existing movement on
         ''' the same day and of the same type; ExisteRegistoManualDataN does that separately.
         ''' </summary>
-        Function GravaRegistoEntradaSaidaManual(ByVal Data As Date, ByVal tipo As String, ByVal qt As Double, ByVal ID_ManualEscolarAnoLetivo As Integer) As LorroTix.DALSASE.RegistoManualEntradaSaida
+        Function GravaRegistoEntradaSaidaManual(ByVal Data As Date, ByVal tipo As String, ByVal qt As Double, ByVal ID_ManualEscolarAnoLetivo As Integer) As InovarDal.DALSASE.RegistoManualEntradaSaida
             Try
-                Dim sl As New LorroTix.DALSASE.RegistoManualEntradaSaida()
+                Dim sl As New InovarDal.DALSASE.RegistoManualEntradaSaida()
                 sl.Fk_ManualEscolarAnoLetivo = ID_ManualEscolarAnoLetivo
                 sl.TipoMovimento = tipo
                 sl.Quantidade = qt
@@ -137,7 +137,7 @@ Namespace Services
 
         Function RemoveRegEntradaSaidasMan(ByVal PK_RegistoManual As Integer) As Boolean
             Try
-                LorroTix.DALSASE.RegistoManualEntradaSaida.Delete(PK_RegistoManual)
+                InovarDal.DALSASE.RegistoManualEntradaSaida.Delete(PK_RegistoManual)
                 Return True
             Catch ex As Exception
                 ' Any exception during the delete gives False, and the exception itself is not
@@ -182,7 +182,7 @@ Namespace Services
             ' once per subject.
             SQL &= " ORDER BY " & ManualEscolar.Columns.Titulo & " asc, " & ManualEscolar.Columns.Disciplina & " asc"
 
-            Dim dttc As DataTable = MilaLia.Core.SQL.Q(BdItem.IDENT, SQL)
+            Dim dttc As DataTable = InovarMais.Core.SQL.Q(BdItem.IDENT, SQL)
             dttc.UnNullify
             For Each r As DataRow In dttc.Rows
                 Dim idManual As Integer = r.Try(ManualEscolarAnoLetivo.Columns.Pk_ManualEscolarAnoLetivo)
@@ -248,7 +248,7 @@ Namespace Services
             SQL &= "WHERE (" & ManualEscolarAnoLetivo.Columns.Fk_AnoEscolar & " = " & FKAno & ") AND (" & ManualEscolarAnoLetivo.Columns.Fk_EscolaAgrupamento & " = " & FKEscolaAgrupamento & ") "
             SQL &= strAtivos
             SQL &= "ORDER BY " & ManualEscolar.Columns.Titulo & " asc , " & ManualEscolar.Columns.Disciplina & " asc"
-            Dim dttc As DataTable = MilaLia.Core.SQL.Q(BdItem.IDENT, SQL)
+            Dim dttc As DataTable = InovarMais.Core.SQL.Q(BdItem.IDENT, SQL)
 
             dttc.UnNullify
 
@@ -316,7 +316,7 @@ Namespace Services
             SQL &= strNivel
             SQL &= " and " & ManualEscolarAnoLetivo.Columns.AnoLectivo & "=" & AnoLetivo
             SQL &= " ORDER BY " & ManualEscolar.Columns.Titulo & " asc, " & ManualEscolar.Columns.Disciplina & " asc"
-            Dim dttc As DataTable = MilaLia.Core.SQL.Q(BdItem.IDENT, SQL)
+            Dim dttc As DataTable = InovarMais.Core.SQL.Q(BdItem.IDENT, SQL)
 
             dttc.UnNullify
 

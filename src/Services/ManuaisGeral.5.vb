@@ -1,10 +1,10 @@
 Imports ManuaisEscolares.Services
-Imports GalmelioMais.Core
-Imports GalmelioMais.Core.Extensions.Data
+Imports InovarMais.Core
+Imports InovarMais.Core.Extensions.Data
 Imports ManuaisEscolares.Models
-Imports GalmelioDal
-Imports GalmelioDal.DALSASE
-Imports GalmelioMais.Core.Shared
+Imports InovarDal
+Imports InovarDal.DALSASE
+Imports InovarMais.Core.Shared
 Namespace Services
 Partial Public Class ManuaisGeral
 

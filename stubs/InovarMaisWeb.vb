@@ -1,0 +1,83 @@
+' Stand-in for InovarMais.Core.Web, the maker's base classes for VWG windows and controls, and for
+' the host's part of a request: the VWG server gives every request an HttpContext with a Session
+' and a referrer, and a file sent to the browser is saved here in the downloads folder of the settings.
+Imports System.Web
+
+Namespace InovarMais.Core.Web
+
+    Public Enum DownloadContentType
+        Excel
+        Pdf
+        Csv
+    End Enum
+
+    Public Class FormBase
+        Inherits Gizmox.WebGUI.Forms.Form
+
+        Public Sub SendFile(ByVal bytes As Byte(), ByVal fileName As String, ByVal contentType As DownloadContentType)
+            Anfitriao.GuardaDownload(bytes, fileName)
+        End Sub
+
+        ''' <summary>Runs the work, then the follow-up, on the calling (UI) thread.</summary>
+        Public Sub StartAsyncTask(ByVal work As Action, ByVal followUp As Action, ByVal interval As Integer, ByVal message As String, ByVal state As Object)
+            work()
+            followUp()
+        End Sub
+
+        Public Sub SetAsyncTaskAsFinished()
+        End Sub
+    End Class
+
+    Public Class UserControlBase
+        Inherits Gizmox.WebGUI.Forms.UserControl
+
+        Public Sub SendFile(ByVal bytes As Byte(), ByVal fileName As String, ByVal contentType As DownloadContentType)
+            Anfitriao.GuardaDownload(bytes, fileName)
+        End Sub
+    End Class
+
+    ''' <summary>The host's request: a session and a referrer for HttpContext.Current, and downloads.</summary>
+    Public Class Anfitriao
+        Private Class Pedido
+            Inherits Hosting.SimpleWorkerRequest
+            Private ReadOnly referrer As String
+            Public Sub New(ByVal referrer As String)
+                MyBase.New("/", AppDomain.CurrentDomain.BaseDirectory, "Form.wgx", "", New IO.StringWriter)
+                Me.referrer = referrer
+            End Sub
+            Public Overrides Function GetKnownRequestHeader(ByVal index As Integer) As String
+                If index = HttpWorkerRequest.HeaderReferer Then Return referrer
+                Return MyBase.GetKnownRequestHeader(index)
+            End Function
+        End Class
+
+        ''' <summary>Gives this thread a request from the referrer's page, with a working Session.</summary>
+        Public Shared Sub Inicia(ByVal referrer As String)
+            ' The settings are read before the request exists; with it, they would come from web.config.
+            If InovarMais.Core.SQL.Ligacao = "" Or PastaDownloads = "" Then Return
+            Dim ctx As New HttpContext(New Pedido(referrer))
+            SessionState.SessionStateUtility.AddHttpSessionStateToContext(ctx, New SessionState.HttpSessionStateContainer("sessao", New SessionState.SessionStateItemCollection, New HttpStaticObjectsCollection, 20, True, HttpCookieMode.UseCookies, SessionState.SessionStateMode.InProc, False))
+            HttpContext.Current = ctx
+        End Sub
+
+        ''' <summary>Saves what the browser would download under the folder of the setting PastaDownloads.</summary>
+        Public Shared ReadOnly Property PastaDownloads As String = IO.Path.GetFullPath(System.Configuration.ConfigurationManager.AppSettings("PastaDownloads"))
+
+        Public Shared Function GuardaDownload(ByVal bytes As Byte(), ByVal fileName As String) As String
+            IO.Directory.CreateDirectory(PastaDownloads)
+            Dim caminho As String = IO.Path.Combine(PastaDownloads, fileName)
+            IO.File.WriteAllBytes(caminho, bytes)
+            Console.WriteLine("Ficheiro enviado: " & caminho)
+            Return caminho
+        End Function
+    End Class
+
+End Namespace
+
+Namespace InovarMais.Core.Web.Style
+    ''' <summary>Stand-in for the renderer's styling of a control: there is no web renderer here.</summary>
+    Public Class Styler
+        Public Shared Sub ForceApply(ByVal control As System.Windows.Forms.Control)
+        End Sub
+    End Class
+End Namespace
