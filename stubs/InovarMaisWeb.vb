@@ -45,6 +45,9 @@ Namespace InovarMais.Core.Web
                 MyBase.New("/", AppDomain.CurrentDomain.BaseDirectory, "Form.wgx", "", New IO.StringWriter)
                 Me.referrer = referrer
             End Sub
+            Public Overrides Function MapPath(ByVal virtualPath As String) As String
+                Return IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, If(virtualPath, "").TrimStart("/"c))
+            End Function
             Public Overrides Function GetKnownRequestHeader(ByVal index As Integer) As String
                 If index = HttpWorkerRequest.HeaderReferer Then Return referrer
                 Return MyBase.GetKnownRequestHeader(index)
@@ -55,6 +58,8 @@ Namespace InovarMais.Core.Web
         Public Shared Sub Inicia(ByVal referrer As String)
             ' The settings are read before the request exists; with it, they would come from web.config.
             If InovarMais.Core.SQL.Ligacao = "" Or PastaDownloads = "" Then Return
+            AppDomain.CurrentDomain.SetData(".appVPath", "/")
+            AppDomain.CurrentDomain.SetData(".appPath", AppDomain.CurrentDomain.BaseDirectory)
             Dim ctx As New HttpContext(New Pedido(referrer))
             SessionState.SessionStateUtility.AddHttpSessionStateToContext(ctx, New SessionState.HttpSessionStateContainer("sessao", New SessionState.SessionStateItemCollection, New HttpStaticObjectsCollection, 20, True, HttpCookieMode.UseCookies, SessionState.SessionStateMode.InProc, False))
             HttpContext.Current = ctx

@@ -1,0 +1,42 @@
+Imports SWF = System.Windows.Forms
+
+''' <summary>What every test of the database and the windows begins with.</summary>
+Public Module Base
+
+    ''' <summary>Empties the tables the tests write (the reference rows stay) and sets up the host's request.</summary>
+    Public Sub BaseLimpa()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-PT")
+        InovarMais.Core.Web.Anfitriao.Inicia("http://localhost/ManuaisEscolares/Form.wgx")
+        InovarMais.Core.SQL.X(InovarMais.Core.Shared.BdItem.SASE, "TRUNCATE ManualEscolar, ManualEscolarAnoLetivo, ManualEscolarAluno, Candidatura, IdentAluno, RegistoManualEntradaSaida, DistribuicaoManuaisPorEscalo, Log, LogEnsinoBasico RESTART IDENTITY; DELETE FROM EstadoManual WHERE Descricao <> 'Novo'")
+    End Sub
+
+    Public Function Escola(ByVal nome As String) As Integer
+        Return New Escolas().DaDicIdNomeEscolaAgrupamento().First(Function(p) p.Value = nome).Key
+    End Function
+
+    ''' <summary>Saves a textbook of year 7 (id 11) at a school in 2026, as the editor does.</summary>
+    Public Function NovoManual(ByVal titulo As String, ByVal isbn As String, ByVal idEscola As Integer, Optional ByVal preco As Double = 10) As Manual
+        Dim m As New Manual(0, titulo, "Editora", isbn, "Autor", "", preco, "Português", 11, idEscola, 2026, 0, True, 0, False, False, 11, preco, True)
+        Assert.Equal("", New ManuaisGeral().VerificaGravaManual(m, "teste"))
+        Return New ManuaisGeral().GetManuaisEscolares(New List(Of Integer)).Last(Function(x) x.ISBN = isbn And x.IDEscola = idEscola)
+    End Function
+
+    Public Function Linhas(ByVal sql As String) As DataTable
+        Return InovarMais.Core.SQL.Q(InovarMais.Core.Shared.BdItem.SASE, sql)
+    End Function
+
+    Public Function Controlo(Of T As SWF.Control)(ByVal pai As SWF.Control, ByVal nome As String) As T
+        Return CType(pai.Controls.Find(nome, True)(0), T)
+    End Function
+
+    ''' <summary>The newest open window of this type.</summary>
+    Public Function Janela(Of T As SWF.Form)() As T
+        Return SWF.Application.OpenForms.OfType(Of T).LastOrDefault()
+    End Function
+
+    Public Sub FechaJanelas()
+        For Each f As SWF.Form In SWF.Application.OpenForms.Cast(Of SWF.Form).ToList
+            f.Close()
+        Next
+    End Sub
+End Module
