@@ -11,7 +11,7 @@ Public Module Programa
     End Sub
 
     Public Function AbreJanelaPrincipal() As Form
-        Dim Definicoes = System.Configuration.ConfigurationManager.AppSettings
+        Dim Definicoes = InovarMais.Core.Web.Anfitriao.Definicoes
         InovarMais.Core.Web.Anfitriao.Inicia(Definicoes("Referrer"))
         Dim AnoLetivo As Integer = CInt(Definicoes("AnoLetivo"))
         Dim DadosInfoJan As New DadosInformativosJanela(CType([Enum].Parse(GetType(Services.TipoPrograma), Definicoes("Programa")), Services.TipoPrograma), _

@@ -781,7 +781,7 @@ Namespace Gizmox.WebGUI.Forms
 
         ''' <summary>Places every hosted control over its cell and every open panel under its row.</summary>
         Friend Sub Reposiciona()
-            If aReposicionar Then Return
+            If aReposicionar OrElse IsDisposed OrElse SmallImageList Is Nothing Then Return
             aReposicionar = True
             Try
                 BeginUpdate()

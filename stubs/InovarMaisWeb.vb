@@ -66,7 +66,9 @@ Namespace InovarMais.Core.Web
         End Sub
 
         ''' <summary>Saves what the browser would download under the folder of the setting PastaDownloads.</summary>
-        Public Shared ReadOnly Property PastaDownloads As String = IO.Path.GetFullPath(System.Configuration.ConfigurationManager.AppSettings("PastaDownloads"))
+        ''' <summary>The program's settings, read before any request exists (with one, they would come from web.config).</summary>
+        Public Shared ReadOnly Property Definicoes As New Specialized.NameValueCollection(System.Configuration.ConfigurationManager.AppSettings)
+        Public Shared ReadOnly Property PastaDownloads As String = IO.Path.GetFullPath(Definicoes("PastaDownloads"))
 
         Public Shared Function GuardaDownload(ByVal bytes As Byte(), ByVal fileName As String) As String
             IO.Directory.CreateDirectory(PastaDownloads)
