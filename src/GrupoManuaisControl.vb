@@ -78,7 +78,7 @@ Public Class GrupoManuaisControl
         Dim bt As New Button
         bt.Width = 25
         bt.CustomTemplate = modelo
-        bt.Text = If(modelo = "DeleteOnGrid", "X", "...")
+        If modelo = "DeleteOnGrid" Then bt.Text = "X"
         bt.Tag = item
         ToolTip1.SetToolTip(bt, dica)
         InovarMais.Core.Web.Style.Styler.ForceApply(bt)

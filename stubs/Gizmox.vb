@@ -779,6 +779,13 @@ Namespace Gizmox.WebGUI.Forms
             End Get
         End Property
 
+        ''' <summary>Where the panels are laid over the list: its parent, beside it, so the list's drawing leaves them alone.</summary>
+        Private ReadOnly Property Anfitriao As SWF.Control
+            Get
+                Return If(Parent, Me)
+            End Get
+        End Property
+
         ''' <summary>Places every hosted control over its cell and every open panel under its row.</summary>
         Friend Sub Reposiciona()
             If aReposicionar OrElse IsDisposed OrElse SmallImageList Is Nothing Then Return
@@ -790,7 +797,7 @@ Namespace Gizmox.WebGUI.Forms
                 Next
                 Dim altura As Integer = SmallImageList.ImageSize.Height
                 For Each painel As ListViewPanelItem In mItems.OfType(Of ListViewPanelItem).ToList
-                    If painel.Panel.Parent IsNot Me Then Controls.Add(painel.Panel)
+                    If painel.Panel.Parent IsNot Anfitriao Then Anfitriao.Controls.Add(painel.Panel)
                     If Not painel.Panel.Visible Then Continue For
                     Dim linhas As Integer = Math.Max(1, CInt(Math.Ceiling(painel.Panel.Height / altura)))
                     For n As Integer = 1 To linhas
@@ -812,7 +819,8 @@ Namespace Gizmox.WebGUI.Forms
                     Next
                     Dim comPainel = TryCast(item, ListViewPanelItem)
                     If comPainel IsNot Nothing AndAlso comPainel.Panel.Visible Then
-                        comPainel.Panel.Bounds = New Rectangle(item.Bounds.Left + 12, item.Bounds.Bottom, ClientSize.Width - 14 - item.Bounds.Left, comPainel.Panel.Height)
+                        Dim canto As Point = If(Anfitriao Is Me, New Point(item.Bounds.Left + 12, item.Bounds.Bottom), Anfitriao.PointToClient(PointToScreen(New Point(item.Bounds.Left + 12, item.Bounds.Bottom))))
+                        comPainel.Panel.Bounds = New Rectangle(canto, New Size(ClientSize.Width - 14 - item.Bounds.Left, comPainel.Panel.Height))
                         comPainel.Panel.BringToFront()
                     End If
                 Next
@@ -890,7 +898,7 @@ Namespace Gizmox.WebGUI.Forms
                     lista.Controls.Remove(s.Control)
                 Next
                 Dim comPainel = TryCast(item, ListViewPanelItem)
-                If comPainel IsNot Nothing Then lista.Controls.Remove(comPainel.Panel)
+                If comPainel IsNot Nothing AndAlso comPainel.Panel.Parent IsNot Nothing Then comPainel.Panel.Parent.Controls.Remove(comPainel.Panel)
             End Sub
             Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
                 Return Reais.GetEnumerator()

@@ -82,9 +82,16 @@ Namespace InovarMais.Core.Web
 End Namespace
 
 Namespace InovarMais.Core.Web.Style
-    ''' <summary>Stand-in for the renderer's styling of a control: there is no web renderer here.</summary>
+    ''' <summary>
+    ''' Stand-in for the renderer's styling of a control: a grid button of a template (drawn as an icon
+    ''' on the web) gets a small font and, when it has no text, "...".
+    ''' </summary>
     Public Class Styler
         Public Shared Sub ForceApply(ByVal control As System.Windows.Forms.Control)
+            Dim bt = TryCast(control, Gizmox.WebGUI.Forms.Button)
+            If bt Is Nothing OrElse bt.CustomTemplate = "" Then Return
+            bt.Font = New System.Drawing.Font("Tahoma", 6.25!, System.Drawing.FontStyle.Bold)
+            If bt.Text = "" Then bt.Text = "..."
         End Sub
     End Class
 End Namespace

@@ -25,8 +25,13 @@ Public Module Base
         Return InovarMais.Core.SQL.Q(InovarMais.Core.Shared.BdItem.SASE, sql)
     End Function
 
+    ''' <summary>The control of this name nearest to pai (panels under list rows hold their own lists).</summary>
     Public Function Controlo(Of T As SWF.Control)(ByVal pai As SWF.Control, ByVal nome As String) As T
-        Return CType(pai.Controls.Find(nome, True)(0), T)
+        Return CType(pai.Controls.Find(nome, True).OrderBy(Function(c) Profundidade(c, pai)).First(), T)
+    End Function
+
+    Private Function Profundidade(ByVal c As SWF.Control, ByVal pai As SWF.Control) As Integer
+        Return If(c Is pai OrElse c Is Nothing, 0, 1 + Profundidade(c.Parent, pai))
     End Function
 
     ''' <summary>The newest open window of this type.</summary>
