@@ -92,6 +92,9 @@ Public Class ImportarExportarTests
         Abre()
         Dim imp As JImportarManuais = Importa(Temporario("manuais.txt"), "btImportarExcel")
         Assert.Equal("São permitidos apenas Ficheiros do tipo Excel", Controlo(Of SWF.Label)(Janela(Of MyOwnMessageBox)(), "LblMessageText").Text)
+        ' The help window opens the guide beside the page the request came from.
+        Controlo(Of SWF.Button)(imp, "btAjuda").PerformClick()
+        Assert.StartsWith("http://localhost/ManuaisEscolares/Manuais/ASE_manuais_escolares.pdf?v=", Controlo(Of G.HtmlBox)(Janela(Of JAjudaImportarManuais)(), "HtmlBox1").Url)
 
         For Each livro As NPOI.SS.UserModel.IWorkbook In {New NPOI.XSSF.UserModel.XSSFWorkbook(), New NPOI.HSSF.UserModel.HSSFWorkbook()}
             Dim folha = livro.CreateSheet("Manuais")

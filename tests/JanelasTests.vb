@@ -224,4 +224,32 @@ Public Class JanelasTests
         Assert.Equal({"Novo"}, s.GetEstados().Select(Function(e) e.Descricao))
         Assert.Contains("descricao Usado", CStr(Linhas("SELECT ValorInicial FROM Log").Rows.Cast(Of DataRow).Single()(0)))
     End Sub
+    <Fact>
+    Public Sub AlunosEscondeEstadosExportarEStock()
+        NovoManual("Alfa", "111", escolaA)
+        Dim definicoes = InovarMais.Core.Web.Anfitriao.Definicoes
+        definicoes("Programa") = "ALUNOS"
+        Try
+            Dim tab As TabManuaisEscolares = Abre()
+            Assert.False(Controlo(Of SWF.Button)(tab, "btEstados").Visible)
+            Assert.False(Controlo(Of SWF.Button)(tab, "btExportar").Visible)
+            Assert.True(Controlo(Of SWF.Button)(tab, "btImportarMan").Visible)
+            Assert.Equal(0, Lista(tab).Columns(4).Width)
+        Finally
+            definicoes("Programa") = "SASE"
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GravarMostraAlteracoesSoDepoisDeCarregar()
+        Dim m As Manual = NovoManual("Alfa", "111", escolaA)
+        Dim ed As New JEditarManualGeral
+        Dim gravar As SWF.Button = Controlo(Of SWF.Button)(ed, "btGravar")
+        Dim original As Drawing.Color = gravar.BackColor
+        ed.Show()
+        ed.PopulateForm(TipoPrograma.SASE, m, New DataTable, New DataTable, 2026, 2026, "2026/27", "", "", False)
+        Assert.Equal(original, gravar.BackColor)
+        Controlo(Of SWF.TextBox)(ed, "txtTitulo").Text = "Alfa 2"
+        Assert.NotEqual(original, gravar.BackColor)
+    End Sub
 End Class
