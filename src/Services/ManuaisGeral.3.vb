@@ -132,13 +132,16 @@ Partial Public Class ManuaisGeral
     End Function
 
     ''' <summary>
-    ''' Stock of every textbook-year record, by its id: its entries less its exits and its loans not
-    ''' yet returned, as DevMovimentos counts them.
+    ''' Stock of every textbook-year record, by its id: its entries less its exits and less its loans
+    ''' not yet returned (no return date), read in one pass.
     ''' </summary>
     Public Function GetQtStockManuais() As Dictionary(Of Integer, Integer)
         Dim d As New Dictionary(Of Integer, Integer)
-        For Each Manual As Models.Manual In GetManuaisEscolares(New List(Of Integer))
-            d(Manual.ID_ManualEscolarAnoLetivo) = CInt(DevMovimentos(Manual).Sum(Function(x) x.Value.Sum(Function(y) y.QtEntrada - y.QtSaida)))
+        For Each r As Models.RegEntradaSaidaMan In ListarRegEntradasSaidasMan()
+            d(r.FK_ManualEscolarAnoLetivo) = d.Try(r.FK_ManualEscolarAnoLetivo, 0) + CInt(If(r.TipoMov = "Entrada", r.Quant, If(r.TipoMov = "Saída", -r.Quant, 0)))
+        Next
+        For Each l As Models.ManuaisAlunos In GetManuaisAlunos()
+            If l.Devolucao <= New DateTime(1900, 1, 1) Then d(l.FK_ManualEscolarAnoLetivo) = d.Try(l.FK_ManualEscolarAnoLetivo, 0) - 1
         Next
         Return d
     End Function
