@@ -712,9 +712,12 @@ Namespace Gizmox.WebGUI.Forms
     Public Class ListViewPanelItem
         Inherits ListViewItem
         Public ReadOnly Property Panel As SWF.Control
+        ''' <summary>Holds the panel beside the list and shows only the part of it over the rows shown.</summary>
+        Friend ReadOnly Moldura As New SWF.Panel With {.Bounds = New Rectangle(-10, -10, 1, 1)}
         Public Sub New(ByVal panel As SWF.Control, ByVal text As String)
             MyBase.New(text)
             Me.Panel = panel
+            Moldura.Controls.Add(panel)
         End Sub
     End Class
 
@@ -742,6 +745,11 @@ Namespace Gizmox.WebGUI.Forms
             HideSelection = False
             SmallImageList = New SWF.ImageList With {.ImageSize = New Size(1, 22)}
             mItems = New ListViewItemCollection(Me)
+            ' Mono's list scrolls with its own scroll bars: hosted controls and panels follow them.
+            For Each nome As String In {"h_scroll", "v_scroll"}
+                Dim barra = TryCast(GetType(SWF.ListView).GetField(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me), SWF.ScrollBar)
+                If barra IsNot Nothing Then AddHandler barra.ValueChanged, Sub() Reposiciona()
+            Next
         End Sub
 
         Public Shadows Property BorderStyle As BorderStyle
@@ -797,7 +805,7 @@ Namespace Gizmox.WebGUI.Forms
                 Next
                 Dim altura As Integer = SmallImageList.ImageSize.Height
                 For Each painel As ListViewPanelItem In mItems.OfType(Of ListViewPanelItem).ToList
-                    If painel.Panel.Parent IsNot Anfitriao Then Anfitriao.Controls.Add(painel.Panel)
+                    If painel.Moldura.Parent IsNot Anfitriao Then Anfitriao.Controls.Add(painel.Moldura)
                     If Not painel.Panel.Visible Then Continue For
                     Dim linhas As Integer = Math.Max(1, CInt(Math.Ceiling(painel.Panel.Height / altura)))
                     For n As Integer = 1 To linhas
@@ -805,6 +813,9 @@ Namespace Gizmox.WebGUI.Forms
                     Next
                 Next
                 EndUpdate()
+                ' The rows shown lie between the header (the top of the first row shown) and the bottom.
+                Dim vista As New Rectangle(0, If(TopItem Is Nothing, 0, TopItem.Bounds.Top), ClientSize.Width, ClientSize.Height)
+                vista.Height -= vista.Top
                 For Each item As ListViewItem In mItems
                     Dim x As Integer = item.Bounds.Left
                     For c As Integer = 0 To Columns.Count - 1
@@ -812,17 +823,20 @@ Namespace Gizmox.WebGUI.Forms
                         If c < item.SubItems.Count AndAlso TypeOf item.SubItems(c) Is ListViewItem.ListViewSubControlItem Then
                             Dim ctl As SWF.Control = CType(item.SubItems(c), ListViewItem.ListViewSubControlItem).Control
                             If ctl.Parent IsNot Me Then Controls.Add(ctl)
-                            ctl.Visible = largura > 0
+                            ctl.Visible = largura > 0 AndAlso vista.Contains(New Point(x + 1, item.Bounds.Top + 1)) AndAlso item.Bounds.Bottom <= vista.Bottom
                             ctl.Bounds = New Rectangle(x + 1, item.Bounds.Top + 1, Math.Max(largura - 2, 0), item.Bounds.Height - 2)
                         End If
                         x += largura
                     Next
                     Dim comPainel = TryCast(item, ListViewPanelItem)
-                    If comPainel IsNot Nothing AndAlso comPainel.Panel.Visible Then
-                        Dim canto As Point = If(Anfitriao Is Me, New Point(item.Bounds.Left + 12, item.Bounds.Bottom), Anfitriao.PointToClient(PointToScreen(New Point(item.Bounds.Left + 12, item.Bounds.Bottom))))
-                        comPainel.Panel.Bounds = New Rectangle(canto, New Size(ClientSize.Width - 14 - item.Bounds.Left, comPainel.Panel.Height))
-                        comPainel.Panel.BringToFront()
-                    End If
+                    If comPainel Is Nothing Then Continue For
+                    Dim area As New Rectangle(item.Bounds.Left + 12, item.Bounds.Bottom, ClientSize.Width - 14 - item.Bounds.Left, comPainel.Panel.Height)
+                    Dim visivel As Rectangle = If(comPainel.Panel.Visible, Rectangle.Intersect(area, vista), Rectangle.Empty)
+                    Dim canto As Point = If(Anfitriao Is Me, visivel.Location, Anfitriao.PointToClient(PointToScreen(visivel.Location)))
+                    ' Closed or out of view, the frame stays shown but as one pixel out of sight (X unmaps empty windows).
+                    comPainel.Moldura.Bounds = If(visivel.IsEmpty, New Rectangle(-10, -10, 1, 1), New Rectangle(canto, visivel.Size))
+                    comPainel.Panel.Bounds = New Rectangle(area.Left - visivel.Left, area.Top - visivel.Top, area.Width, area.Height)
+                    comPainel.Moldura.BringToFront()
                 Next
             Finally
                 aReposicionar = False
@@ -898,7 +912,7 @@ Namespace Gizmox.WebGUI.Forms
                     lista.Controls.Remove(s.Control)
                 Next
                 Dim comPainel = TryCast(item, ListViewPanelItem)
-                If comPainel IsNot Nothing AndAlso comPainel.Panel.Parent IsNot Nothing Then comPainel.Panel.Parent.Controls.Remove(comPainel.Panel)
+                If comPainel IsNot Nothing AndAlso comPainel.Moldura.Parent IsNot Nothing Then comPainel.Moldura.Parent.Controls.Remove(comPainel.Moldura)
             End Sub
             Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
                 Return Reais.GetEnumerator()
