@@ -170,7 +170,15 @@ Public Class JanelasTests
         reg.Close()
         Assert.Equal("5", lv.Items(0).SubItems(4).Text)
 
-        ' The list reloaded with the group open again. Delete the only school: the textbook goes.
+        ' The list reloaded with the group open again. Edit the school's row from its button.
+        painel = Lista(CType(lv.Items(0), G.ListViewPanelItem).Panel)
+        CType(CType(painel.Items(0).SubItems(7), G.ListViewItem.ListViewSubControlItem).Control, SWF.Button).PerformClick()
+        Dim ed As JEditarManualGeral = Janela(Of JEditarManualGeral)()
+        Controlo(Of SWF.TextBox)(ed, "txtTitulo").Text = "Alfa 2"
+        Controlo(Of SWF.Button)(ed, "btGravar").PerformClick()
+        Assert.Equal("Alfa 2", lv.Items(0).Text)
+
+        ' Delete the only school: the textbook goes.
         painel = Lista(CType(lv.Items(0), G.ListViewPanelItem).Panel)
         CType(CType(painel.Items(0).SubItems(8), G.ListViewItem.ListViewSubControlItem).Control, SWF.Button).PerformClick()
         Responde(True)
