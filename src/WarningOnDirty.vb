@@ -7,7 +7,6 @@ Public Class WarningOnDirty
     Private WarningControl As System.Windows.Forms.Control
     Private CorOriginal As Color
     Private WarningsAtivos As Boolean = True
-    Public Property Dirty As Boolean
 
     Public Sub SetWarningControl(ByVal Controlo As System.Windows.Forms.Control)
         WarningControl = Controlo
@@ -32,13 +31,11 @@ Public Class WarningOnDirty
 
     ''' <summary>Back to no unsaved changes: the save button shows as it was.</summary>
     Public Sub SetOriginalWarningControlTemplate()
-        Dirty = False
         If WarningControl IsNot Nothing Then WarningControl.BackColor = CorOriginal
     End Sub
 
     Private Sub Alterou(ByVal sender As Object, ByVal e As EventArgs)
         If Not WarningsAtivos OrElse WarningControl Is Nothing Then Return
-        Dirty = True
         WarningControl.BackColor = Color.Gold
     End Sub
 End Class

@@ -15,10 +15,7 @@ Namespace InovarMais.Core
         End Function
 
         Public Shared Sub X(ByVal bd As [Shared].BdItem, ByVal sql As String)
-            Using c As New NpgsqlConnection(Ligacao), cmd As New NpgsqlCommand(sql, c)
-                c.Open()
-                cmd.ExecuteNonQuery()
-            End Using
+            Escalar(sql, New List(Of NpgsqlParameter))
         End Sub
 
         Friend Shared Function Q(ByVal sql As String, ByVal parametros As IEnumerable(Of NpgsqlParameter)) As DataTable
