@@ -73,6 +73,9 @@ Namespace CrystalDecisions.CrystalReports.Engine
         Public Function ExportToStream(ByVal formato As [Shared].ExportFormatType) As System.IO.Stream
             If GlobalFontSettings.FontResolver Is Nothing Then GlobalFontSettings.FontResolver = New FontesDejaVu
             Dim documento As New PdfDocument
+            ' Under Mono the compressed streams come out cut short: the file is saved uncompressed.
+            documento.Options.NoCompression = True
+            documento.Options.CompressContentStreams = False
             Dim pagina As PdfPage = documento.AddPage()
             Dim g As XGraphics = XGraphics.FromPdfPage(pagina)
             Dim titulo As String = DataDefinition.FormulaFields("Titulo").Text.Trim("'"c)

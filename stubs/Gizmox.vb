@@ -340,6 +340,11 @@ Namespace Gizmox.WebGUI.Forms
         Implements Control
         Public Property ClientMode As Boolean
         Public Property Url As String
+        ''' <summary>A click opens Url, under the application's folder, in a new browser window of the host.</summary>
+        Protected Overrides Sub OnLinkClicked(ByVal e As SWF.LinkLabelLinkClickedEventArgs)
+            MyBase.OnLinkClicked(e)
+            If Url <> "" Then InovarMais.Core.Web.Anfitriao.AbreEndereco(Url)
+        End Sub
     End Class
 
     Public Class Button
@@ -349,6 +354,10 @@ Namespace Gizmox.WebGUI.Forms
         Public Property BorderColor As BorderColor
         Public Property BorderWidth As BorderWidth
         Public Property BorderStyle As BorderStyle
+        ''' <summary>Raises Click even on a hidden button, as VWG does (Windows Forms ignores it there).</summary>
+        Public Shadows Sub PerformClick()
+            OnClick(EventArgs.Empty)
+        End Sub
     End Class
 
     Public Class CheckBox
@@ -424,6 +433,10 @@ Namespace Gizmox.WebGUI.Forms
         Inherits SWF.MaskedTextBox
         Implements Control
         Public Property BorderColor As BorderColor
+        ''' <summary>Typing goes over the mask's characters, as in the browser (in insert mode a full mask takes nothing).</summary>
+        Public Sub New()
+            InsertKeyMode = SWF.InsertKeyMode.Overwrite
+        End Sub
         Public Shadows Property TextAlign As HorizontalAlignment
             Get
                 Return CType(MyBase.TextAlign, HorizontalAlignment)
@@ -897,16 +910,21 @@ Namespace Gizmox.WebGUI.Forms
                 Remove(Reais(index))
             End Sub
             Public Sub Remove(ByVal item As ListViewItem)
-                Tira(item)
                 CType(lista, SWF.ListView).Items.Remove(item)
+                Tira(item)
                 lista.Reposiciona()
             End Sub
             Public Sub Clear()
-                For Each linha As ListViewItem In Reais
+                Dim linhas As List(Of ListViewItem) = Reais
+                CType(lista, SWF.ListView).Items.Clear()
+                For Each linha As ListViewItem In linhas
                     Tira(linha)
                 Next
-                CType(lista, SWF.ListView).Items.Clear()
             End Sub
+            ''' <summary>
+            ''' Takes a row's controls and frame off the screen once the row has left the list (taking the
+            ''' frame out hides its panel, whose handler repositions the rows still listed).
+            ''' </summary>
             Private Sub Tira(ByVal item As ListViewItem)
                 For Each s In item.SubItems.OfType(Of ListViewItem.ListViewSubControlItem)
                     lista.Controls.Remove(s.Control)

@@ -1,6 +1,7 @@
 ' Stand-in for InovarMais.Core.Web, the maker's base classes for VWG windows and controls, and for
 ' the host's part of a request: the VWG server gives every request an HttpContext with a Session
-' and a referrer, and a file sent to the browser is saved here in the downloads folder of the settings.
+' and a referrer, a file sent to the browser is saved here in the downloads folder of the settings, and
+' an address opened in a new browser window is said on standard output.
 Imports System.Web
 
 Namespace InovarMais.Core.Web
@@ -77,6 +78,12 @@ Namespace InovarMais.Core.Web
             Console.WriteLine("Ficheiro enviado: " & caminho)
             Return caminho
         End Function
+
+        ''' <summary>Opens an address of the application (a path under its folder) in a new browser window: here it says the address.</summary>
+        Public Shared Sub AbreEndereco(ByVal caminho As String)
+            Dim pagina As String = HttpContext.Current.Request.UrlReferrer.GetLeftPart(UriPartial.Path)
+            Console.WriteLine("Endereço aberto: " & pagina.Substring(0, pagina.LastIndexOf("/")) & caminho)
+        End Sub
     End Class
 
 End Namespace
