@@ -196,6 +196,7 @@ Public Class JConfEstadosManuais
             sManuais.ApagaEstado( _
             estado.IdEstado _
                    )
+            PreencheLV()
 
             ' For example, ID 5 "Novo", inactive gives "Estado com ID 5, descricao Novo, não
             ' ativo."

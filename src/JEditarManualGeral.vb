@@ -181,6 +181,7 @@ Public Class JEditarManualGeral
             dto.Preco = dto.PrecoReferencia
             dto.ISBN = txtISBN.Text
             dto.AtualizaAnoTipoEnsinoPeloCodigoAno(IdAnoLetivoNovoManual)
+            dto.Fk_AnoEscolarRef = IDAnoLetivoOriginal
             Dim Msg As String = sManuais.VerificaGravaManual(dto, strLogDB)
             ' A non-empty message keeps the popup open and skips logging.
             If Not Msg = "" Then

@@ -59,16 +59,19 @@ Public Class JanelasTests
         Assert.Equal({"Alfa", "Beta"}, lv.Items.Cast(Of G.ListViewItem).Select(Function(i) i.Text))
         Assert.Equal("10", lv.Items(0).SubItems(4).Text)
 
-        Controlo(Of SWF.TextBox)(tab, "txtProcTitulo").Text = "bet"
-        Enter(Controlo(Of SWF.TextBox)(tab, "txtProcTitulo"))
-        Assert.Equal({"Beta"}, lv.Items.Cast(Of G.ListViewItem).Select(Function(i) i.Text))
-
-        Controlo(Of SWF.Button)(tab, "btReload").PerformClick()
         lv.Items(0).Selected = True
         Clica(lv)
         Dim painel = CType(lv.Items(0), G.ListViewPanelItem).Panel
         Assert.True(painel.Visible)
         Assert.Equal(2, Lista(painel).Items.Count)
+
+        ' The filter rebuilds the list, and the open panel leaves the screen with its row.
+        Controlo(Of SWF.TextBox)(tab, "txtProcTitulo").Text = "bet"
+        Enter(Controlo(Of SWF.TextBox)(tab, "txtProcTitulo"))
+        Assert.Equal({"Beta"}, lv.Items.Cast(Of G.ListViewItem).Select(Function(i) i.Text))
+        Assert.DoesNotContain(painel.Parent, lv.Parent.Controls.Cast(Of SWF.Control))
+        Controlo(Of SWF.Button)(tab, "btReload").PerformClick()
+        Assert.Equal(2, lv.Items.Count)
     End Sub
 
     <Fact>
@@ -101,15 +104,16 @@ Public Class JanelasTests
         Assert.True(CType(Lista(tab).Items(0), G.ListViewPanelItem).Panel.Visible)
         Assert.Equal("Inserido um Novo Manual", Linhas("SELECT Alteracoes FROM Log").Rows(0)(0))
 
-        ' The same ISBN, year and school again is refused.
+        ' The ISBN, year and school of a textbook the import saved are refused.
+        NovoManual("Beta", "222", escolaA)
         Controlo(Of SWF.Button)(tab, "btNovoManual").PerformClick()
         ed = Janela(Of JEditarManualGeral)()
-        Controlo(Of SWF.TextBox)(ed, "txtTitulo").Text = "Alfa"
-        Controlo(Of SWF.TextBox)(ed, "txtISBN").Text = "111"
+        Controlo(Of SWF.TextBox)(ed, "txtTitulo").Text = "Beta"
+        Controlo(Of SWF.TextBox)(ed, "txtISBN").Text = "222"
         Controlo(Of SWF.ComboBox)(ed, "cmbAno").SelectedValue = 11
         Controlo(Of SWF.ComboBox)(ed, "cmbEscola").SelectedValue = escolaA
         Controlo(Of SWF.Button)(ed, "btGravar").PerformClick()
-        Assert.Contains("Já existe um registo com o ISBN 111", Mensagem())
+        Assert.Contains("Já existe um registo com o ISBN 222", Mensagem())
     End Sub
 
     <Fact>
@@ -215,6 +219,7 @@ Public Class JanelasTests
         CType(lv.Items(1).SubItems(0), G.ListViewItem.ListViewSubControlItem).Control.Text = "Usado"
         Controlo(Of SWF.Button)(est, "btGravar").PerformClick()
         Assert.Equal({"Novo", "Usado"}, s.GetEstados().Select(Function(e) e.Descricao))
+        Assert.True(est.IsDisposed)
 
         ' "Novo" in use by a loan stays; "Usado" is deleted with its log row.
         Dim c As New InovarDal.DALSASE.Candidatura With {.AnoLectivo = 2026}
@@ -229,6 +234,7 @@ Public Class JanelasTests
             Controlo(Of SWF.Button)(est, "btnApagaEstado").PerformClick()
             Responde(True)
         Next
+        Controlo(Of SWF.Button)(est, "btGravar").PerformClick()
         Assert.Equal({"Novo"}, s.GetEstados().Select(Function(e) e.Descricao))
         Assert.Contains("descricao Usado", CStr(Linhas("SELECT ValorInicial FROM Log").Rows.Cast(Of DataRow).Single()(0)))
     End Sub
