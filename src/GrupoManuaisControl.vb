@@ -10,7 +10,6 @@ Public Class GrupoManuaisControl
     Inherits InovarMais.Core.Web.UserControlBase
 
     Public Property Lista As List(Of Models.Manual)
-    Public Property IdManual As Integer
     Dim Pai As TabManuaisEscolares
     Dim DadosInfoJan As Models.DadosInformativosJanela
     Dim DicEscolas As Dictionary(Of Integer, String)
@@ -23,7 +22,6 @@ Public Class GrupoManuaisControl
         Me.Pai = Pai
         Me.DadosInfoJan = DadosInfoJan
         Me.Lista = Lista
-        Me.IdManual = IdManual
         Me.DicEscolas = DicEscolas
         Me.DicAnosEscolares = DicAnosEscolares
         Me.MostrarControlosEdicao = MostrarControlosEdicao

@@ -42,7 +42,7 @@ Partial Class JErrosProgressBar
         Me.LblMessageBoxTitle.TabIndex = 0
         Me.LblMessageBoxTitle.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'LblMessageText
+        'txtErros
         '
         Me.txtErros.Anchor = CType((((Gizmox.WebGUI.Forms.AnchorStyles.Top Or Gizmox.WebGUI.Forms.AnchorStyles.Bottom) _
                     Or Gizmox.WebGUI.Forms.AnchorStyles.Left) _

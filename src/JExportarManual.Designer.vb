@@ -44,9 +44,6 @@ Partial Class JExportarManual
         Me.LblMessageBoxTitle.TabIndex = 0
         Me.LblMessageBoxTitle.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'LblMessageText
-        '
-        '
         'rdTodos
         '
         Me.rdTodos.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

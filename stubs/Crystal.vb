@@ -7,7 +7,6 @@ Imports PdfSharp.Pdf
 
 Namespace CrystalDecisions.Shared
     Public Enum ExportFormatType
-        NoFormat
         PortableDocFormat
     End Enum
     Public Class ExportOptions

@@ -12,12 +12,13 @@ Namespace Gizmox.WebGUI.Forms
     End Interface
 
 #Region "Enums"
+    ' Values keep the numbers of their Windows Forms namesakes, if any: the designers also assign them to
+    ' Windows Forms properties.
     Public Enum DockStyle
         None = 0
         Top = 1
         Bottom = 2
         Left = 3
-        Right = 4
         Fill = 5
     End Enum
     <Flags()> Public Enum AnchorStyles
@@ -34,97 +35,58 @@ Namespace Gizmox.WebGUI.Forms
     End Enum
     Public Enum ExtendedHorizontalAlignment
         Left = 0
-        Right = 1
-        Center = 2
     End Enum
     Public Enum BorderStyle
         None = 0
         FixedSingle = 1
-        Fixed3D = 2
         Solid
         Dashed
-        Dotted
-        [Double]
         Groove
         Inset
-        Outset
-        Ridge
         FixedDashDotDot
         BottomOnly
     End Enum
     Public Enum FormBorderStyle
         None = 0
         FixedSingle = 1
-        Fixed3D = 2
-        FixedDialog = 3
-        Sizable = 4
     End Enum
     Public Enum ComboBoxStyle
-        Simple = 0
-        DropDown = 1
         DropDownList = 2
     End Enum
     Public Enum ImageLayout
-        None = 0
-        Tile = 1
         Center = 2
         Stretch = 3
         Zoom = 4
     End Enum
     Public Enum SizeType
-        AutoSize = 0
         Absolute = 1
         Percent = 2
     End Enum
     Public Enum CheckState
-        Unchecked = 0
         Checked = 1
-        Indeterminate = 2
     End Enum
     Public Enum SelectionMode
-        None = 0
-        One = 1
-        MultiSimple = 2
         MultiExtended = 3
     End Enum
     Public Enum AutoValidate
-        Inherit = -1
-        Disable = 0
         EnablePreventFocusChange = 1
-        EnableAllowFocusChange = 2
     End Enum
     Public Enum DialogResult
         None = 0
         OK = 1
         Cancel = 2
-        Abort = 3
-        Retry = 4
-        Ignore = 5
-        Yes = 6
-        No = 7
     End Enum
     Public Enum MessageBoxButtons
         OK = 0
-        OKCancel = 1
-        AbortRetryIgnore = 2
-        YesNoCancel = 3
-        YesNo = 4
-        RetryCancel = 5
     End Enum
     Public Enum MessageBoxIcon
-        None = 0
-        [Error] = 16
-        Question = 32
         Exclamation = 48
-        Information = 64
     End Enum
     Public Enum ListViewColumnType
         StringType
         TextBox
         Control
         Bool
-        Number
-        [Date]
     End Enum
 #End Region
 
@@ -171,8 +133,6 @@ Namespace Gizmox.WebGUI.Forms
 
     Public Class RowStyle
         Inherits SWF.RowStyle
-        Public Sub New()
-        End Sub
         Public Sub New(ByVal type As SizeType, ByVal height As Single)
             MyBase.New(CType(type, SWF.SizeType), height)
         End Sub
@@ -482,8 +442,8 @@ Namespace Gizmox.WebGUI.Forms
                 Return CType(MyBase.SelectionMode, SelectionMode)
             End Get
             Set(ByVal value As SelectionMode)
-                ' A checked list takes one or no selection in Windows Forms; checking is what counts.
-                MyBase.SelectionMode = If(value = SelectionMode.None, SWF.SelectionMode.None, SWF.SelectionMode.One)
+                ' A checked list takes one selection at most in Windows Forms; checking is what counts.
+                MyBase.SelectionMode = SWF.SelectionMode.One
             End Set
         End Property
         Protected Overrides Sub OnItemCheck(ByVal ice As SWF.ItemCheckEventArgs)
@@ -494,11 +454,6 @@ Namespace Gizmox.WebGUI.Forms
 
     Public Class ToolTip
         Inherits SWF.ToolTip
-        Public Sub New()
-        End Sub
-        Public Sub New(ByVal container As ComponentModel.IContainer)
-            MyBase.New(container)
-        End Sub
     End Class
 
     Public Class DataGridView
@@ -555,16 +510,9 @@ Namespace Gizmox.WebGUI.Forms
         Public Property FileName As String
         Public Property Title As String
         Public Property Filter As String
-        Public Property Multiselect As Boolean
         Public Property Tag As Object
         Public ReadOnly Property File As New FicheiroEnviado(Me)
         Public Event FileOk(ByVal sender As Object, ByVal e As ComponentModel.CancelEventArgs)
-
-        Public Sub New()
-        End Sub
-        Public Sub New(ByVal container As ComponentModel.IContainer)
-            container.Add(Me)
-        End Sub
 
         Public Function ShowDialog() As DialogResult
             Using dialogo As New SWF.OpenFileDialog With {.Title = Title}
@@ -943,7 +891,7 @@ Namespace Gizmox.WebGUI.Forms
         Function ToWinForms(ByVal value As BorderStyle) As SWF.BorderStyle
             Select Case value
                 Case BorderStyle.None : Return SWF.BorderStyle.None
-                Case BorderStyle.Fixed3D, BorderStyle.Groove, BorderStyle.Inset, BorderStyle.Outset, BorderStyle.Ridge : Return SWF.BorderStyle.Fixed3D
+                Case BorderStyle.Groove, BorderStyle.Inset : Return SWF.BorderStyle.Fixed3D
                 Case Else : Return SWF.BorderStyle.FixedSingle
             End Select
         End Function

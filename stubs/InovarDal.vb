@@ -1,6 +1,6 @@
-' Stand-in for InovarDal, the maker's data layer (SubSonic 2 active records): each class is a table
-' of the program's PostgreSQL database (src/BaseDados/schema.sql), its properties are the columns,
-' and records are read, saved and deleted for real.
+' Stand-in for InovarDal and InovarProfissionalDAL, the maker's data layers (SubSonic 2 active
+' records): each class is a table of the program's PostgreSQL database (src/BaseDados/schema.sql),
+' its properties are the columns, and records are read, saved and deleted for real.
 Imports Npgsql
 Imports SubSonic
 
@@ -243,7 +243,7 @@ Namespace InovarDal.DALIDENT
 
     Public Class EscolasAgrupamentoNivelEnsino : Inherits ActiveRecord(Of EscolasAgrupamentoNivelEnsino)
         Public Class Columns
-            Public Const Pk_EscolasAgrupamentoNivelEnsino = "Pk_EscolasAgrupamentoNivelEnsino", Fk_EscolaAgrupamento = "Fk_EscolaAgrupamento", Fk_NivelEnsino = "Fk_NivelEnsino"
+            Public Const Fk_EscolaAgrupamento = "Fk_EscolaAgrupamento", Fk_NivelEnsino = "Fk_NivelEnsino"
         End Class
         Public Property Pk_EscolasAgrupamentoNivelEnsino As Integer
         Public Property Fk_EscolaAgrupamento As Integer
@@ -303,7 +303,7 @@ Namespace InovarDal.DALSASE
             Public Const Pk_Candidatura = "Pk_Candidatura", AnoLectivo = "AnoLectivo", Fk_Aluno = "Fk_Aluno", Fk_Ano = "Fk_Ano", Fk_Escalao = "Fk_Escalao",
                          Fk_Escola = "Fk_Escola", Fk_Matricula = "Fk_Matricula", Fk_Turma = "Fk_Turma", MatriculaInovarAlunos = "MatriculaInovarAlunos",
                          MatriculaInovarProfissional = "MatriculaInovarProfissional", NomeTurma = "NomeTurma", Repetente = "Repetente",
-                         SemLivros = "SemLivros", EmprestimoLivros = "EmprestimoLivros"
+                         SemLivros = "SemLivros"
         End Class
         Public Property Pk_Candidatura As Integer
         Public Property AnoLectivo As Integer

@@ -9,7 +9,6 @@ Namespace InovarMais.Core.Web
     Public Enum DownloadContentType
         Excel
         Pdf
-        Csv
     End Enum
 
     Public Class FormBase
@@ -66,11 +65,11 @@ Namespace InovarMais.Core.Web
             HttpContext.Current = ctx
         End Sub
 
-        ''' <summary>Saves what the browser would download under the folder of the setting PastaDownloads.</summary>
         ''' <summary>The program's settings, read before any request exists (with one, they would come from web.config).</summary>
         Public Shared ReadOnly Property Definicoes As New Specialized.NameValueCollection(System.Configuration.ConfigurationManager.AppSettings)
         Public Shared ReadOnly Property PastaDownloads As String = IO.Path.GetFullPath(Definicoes("PastaDownloads"))
 
+        ''' <summary>Saves what the browser would download under the folder of the setting PastaDownloads.</summary>
         Public Shared Function GuardaDownload(ByVal bytes As Byte(), ByVal fileName As String) As String
             IO.Directory.CreateDirectory(PastaDownloads)
             Dim caminho As String = IO.Path.Combine(PastaDownloads, fileName)

@@ -7,8 +7,36 @@ Public Module Base
     Public Sub BaseLimpa()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-PT")
         InovarMais.Core.Web.Anfitriao.Inicia("http://localhost/ManuaisEscolares/Form.wgx")
-        InovarMais.Core.SQL.X(InovarMais.Core.Shared.BdItem.SASE, "TRUNCATE ManualEscolar, ManualEscolarAnoLetivo, ManualEscolarAluno, Candidatura, IdentAluno, RegistoManualEntradaSaida, DistribuicaoManuaisPorEscalo, Log, LogEnsinoBasico RESTART IDENTITY; DELETE FROM EstadoManual WHERE Descricao <> 'Novo'")
+        InovarMais.Core.SQL.X(InovarMais.Core.Shared.BdItem.SASE, "TRUNCATE ManualEscolar, ManualEscolarAnoLetivo, ManualEscolarAluno, Candidatura, IdentAluno, RegistoManualEntradaSaida, DistribuicaoManuaisPorEscalo, EstadoManual, Log, LogEnsinoBasico RESTART IDENTITY")
+        Call New ManuaisGeral().SaveEstados(New List(Of EstadoManuais) From {New EstadoManuais(0, "Novo", True)})
     End Sub
+
+    ''' <summary>Opens the main window as the start does and returns its Manuais tab.</summary>
+    Public Function Abre() As TabManuaisEscolares
+        Dim principal As SWF.Form = Programa.AbreJanelaPrincipal()
+        principal.Show()
+        Return Controlo(Of TabManuaisEscolares)(principal, "TabManuaisEscolares1")
+    End Function
+
+    Public Sub Invoca(ByVal c As SWF.Control, ByVal metodo As String, ByVal e As EventArgs)
+        GetType(SWF.Control).GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
+    Public Sub Clica(ByVal c As SWF.Control)
+        Invoca(c, "OnClick", EventArgs.Empty)
+    End Sub
+
+    Public Sub Enter(ByVal c As SWF.Control)
+        Invoca(c, "OnKeyDown", New SWF.KeyEventArgs(SWF.Keys.Enter))
+    End Sub
+
+    Public Sub Responde(ByVal sim As Boolean)
+        Controlo(Of SWF.Button)(Janela(Of MyYesOrNoMessageBox)(), If(sim, "BtSim", "BtNao")).PerformClick()
+    End Sub
+
+    Public Function Mensagem() As String
+        Return Controlo(Of SWF.Label)(Janela(Of MyOwnMessageBox)(), "LblMessageText").Text
+    End Function
 
     Public Function Escola(ByVal nome As String) As Integer
         Return New Escolas().DaDicIdNomeEscolaAgrupamento().First(Function(p) p.Value = nome).Key

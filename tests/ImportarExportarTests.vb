@@ -9,7 +9,6 @@ Public Class ImportarExportarTests
     Private ReadOnly escolaA As Integer = Escola("Escola Básica n.º 1")
     Private ReadOnly escolaB As Integer = Escola("Escola Secundária")
     Private tab As TabManuaisEscolares
-    Private principal As SWF.Form
 
     Public Sub New()
         BaseLimpa()
@@ -17,12 +16,6 @@ Public Class ImportarExportarTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         FechaJanelas()
-    End Sub
-
-    Private Sub Abre()
-        principal = Programa.AbreJanelaPrincipal()
-        principal.Show()
-        tab = Controlo(Of TabManuaisEscolares)(principal, "TabManuaisEscolares1")
     End Sub
 
     ''' <summary>Opens the import window, picks the file with the button of its type and returns the window.</summary>
@@ -52,7 +45,7 @@ Public Class ImportarExportarTests
         IO.File.WriteAllText(csv, "7.º Ano - Português;Alfa;111;Ana;Porto;12.50 €" & vbLf &
                                   "13.º Ano - Física;Gama;333;Rui;Areal;9" & vbLf &
                                   "8º Ano - Inglês;Beta;222;Rui;Areal;abc" & vbLf, Text.Encoding.UTF8)
-        Abre()
+        tab = Abre()
         Dim imp As JImportarManuais = Importa(csv, "btImportar")
         Dim lidas = Linhas(imp)
         Assert.Equal({"Alfa", "Gama", "Gama", "Gama", "Beta"}, lidas.Select(Function(i) i.SubItems(4).Text))
@@ -69,13 +62,12 @@ Public Class ImportarExportarTests
         Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(pdf, 0, 4))
 
         ' Tick all (the red row stays out), two schools, save.
-        Dim todos As SWF.CheckBox = Controlo(Of SWF.CheckBox)(imp, "chkSeleccionar")
-        GetType(SWF.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(todos, {EventArgs.Empty})
+        Clica(Controlo(Of SWF.CheckBox)(imp, "chkSeleccionar"))
         Dim escolas As SWF.CheckedListBox = Controlo(Of SWF.CheckedListBox)(imp, "chkLstEscolas")
         escolas.SetItemChecked(0, True)
         escolas.SetItemChecked(1, True)
         Controlo(Of SWF.Button)(imp, "btGravar").PerformClick()
-        Controlo(Of SWF.Button)(Janela(Of MyYesOrNoMessageBox)(), "BtSim").PerformClick()
+        Responde(True)
 
         Dim gravados = s.GetManuaisEscolares(New List(Of Integer))
         Assert.Equal(8, gravados.Count)
@@ -89,9 +81,9 @@ Public Class ImportarExportarTests
 
     <Fact>
     Public Sub ImportaExcelNosDoisFormatosERecusaOutroTipo()
-        Abre()
+        tab = Abre()
         Dim imp As JImportarManuais = Importa(Temporario("manuais.txt"), "btImportarExcel")
-        Assert.Equal("São permitidos apenas Ficheiros do tipo Excel", Controlo(Of SWF.Label)(Janela(Of MyOwnMessageBox)(), "LblMessageText").Text)
+        Assert.Equal("São permitidos apenas Ficheiros do tipo Excel", Mensagem())
         ' The help window opens the guide beside the page the request came from.
         Controlo(Of SWF.Button)(imp, "btAjuda").PerformClick()
         Assert.StartsWith("http://localhost/ManuaisEscolares/Manuais/ASE_manuais_escolares.pdf?v=", Controlo(Of G.HtmlBox)(Janela(Of JAjudaImportarManuais)(), "HtmlBox1").Url)
@@ -135,11 +127,11 @@ Public Class ImportarExportarTests
 
     <Fact>
     Public Sub ExportaComAsTresOpcoes()
-        NovoManual("Alfa", "111", escolaA, 12.5)
+        Dim alfa As New InovarDal.DALIDENT.ManualEscolar(NovoManual("Alfa", "111", escolaA, 12.5).IDManual) With {.EstaDisponivel = False}
+        alfa.Save()
         Dim m As Manual = NovoManual("Beta", "222", escolaB)
         s.GravaRegistoEntradaSaidaManual(Date.Today, "Entrada", 4, m.ID_ManualEscolarAnoLetivo)
-        InovarMais.Core.SQL.X(InovarMais.Core.Shared.BdItem.IDENT, "UPDATE ManualEscolar SET EstaDisponivel = false WHERE Isbn = '111'")
-        Abre()
+        tab = Abre()
         For Each opcao In {"rdTodos", "rdDisponiveis", "rdIndisponiveis"}
             Controlo(Of SWF.Button)(tab, "btExportar").PerformClick()
             Dim exp As JExportarManual = Janela(Of JExportarManual)()
@@ -163,9 +155,11 @@ Public Class ImportarExportarTests
 
     <Fact>
     Public Sub MovimentosPorGrupoManualEData()
-        Dim m As Manual = NovoManual("Alfa", "111", escolaA)
-        NovoManual("Alfa", "111", escolaB)
-        NovoManual("Beta", "222", escolaB)
+        NovoManual("Alfa", "111", escolaA)
+        Dim m As Manual = NovoManual("Alfa", "111", escolaB)
+        Dim beta As Manual = NovoManual("Beta", "222", escolaB)
+        ' Ids that differ: register rows 2 and 3 are of textbook-year record 2, lent to student 1.
+        s.GravaRegistoEntradaSaidaManual(New Date(2026, 9, 1), "Entrada", 5, beta.ID_ManualEscolarAnoLetivo)
         s.GravaRegistoEntradaSaidaManual(New Date(2026, 9, 1), "Entrada", 10, m.ID_ManualEscolarAnoLetivo)
         s.GravaRegistoEntradaSaidaManual(New Date(2026, 9, 3), "Saida", 2, m.ID_ManualEscolarAnoLetivo)
         Dim a As New InovarDal.DALIDENT.IdentAluno With {.Nome = "Ana Silva"}
@@ -173,17 +167,15 @@ Public Class ImportarExportarTests
         Dim c As New InovarDal.DALSASE.Candidatura With {.Fk_Aluno = a.Pk_IdentAluno, .AnoLectivo = 2026}
         c.Save()
         s.SaveManuaisAlunos(New List(Of ManuaisAlunos) From {New ManuaisAlunos(0, 0, New Date(2026, 9, 2), m, "7A", s.TentaEncontrarEstadoNovo(), 0, False, New Date(1900, 1, 1), c.Pk_Candidatura, m.ID_ManualEscolarAnoLetivo, False)}, "t")
-        Abre()
-        Dim separadores As SWF.TabControl = Controlo(Of SWF.TabControl)(principal, "MenuManuaisStock")
-        separadores.SelectedIndex = 1
-        Dim mov As MovimentosStockManuais = Controlo(Of MovimentosStockManuais)(principal, "MovimentosStockManuais1")
+        tab = Abre()
+        Controlo(Of SWF.TabControl)(tab.FindForm(), "MenuManuaisStock").SelectedIndex = 1
+        Dim mov As MovimentosStockManuais = Controlo(Of MovimentosStockManuais)(tab.FindForm(), "MovimentosStockManuais1")
         Dim grupos As G.ListView = Controlo(Of G.ListView)(mov, "LV_Manuais")
         Assert.Equal({"111", "222"}, grupos.Items.Cast(Of G.ListViewItem).Select(Function(i) i.SubItems(1).Text))
         Assert.Equal("7", grupos.Items(0).SubItems(4).Text)
 
-        Dim clica = Sub(ctl As SWF.Control) GetType(SWF.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
         grupos.Items(0).Selected = True
-        clica(grupos)
+        Clica(grupos)
         Dim stock As G.ListView = Controlo(Of G.ListView)(mov, "LV_Stock")
         Assert.Equal(3, stock.Items.Count)
         Assert.Equal({"10", "9", "7"}, stock.Items.Cast(Of G.ListViewItem).Select(Function(i) i.SubItems(3).Text))
@@ -193,13 +185,13 @@ Public Class ImportarExportarTests
 
         ' A date's detail names the student.
         stock.Items(1).Selected = True
-        clica(stock)
+        Clica(stock)
         Dim detalhe As G.ListView = Controlo(Of G.ListView)(CType(stock.Items(1), G.ListViewPanelItem).Panel, "LV_Movimentos")
         Assert.Equal("Ana Silva", detalhe.Items(0).Text)
 
         ' The filter by title leaves one group; one textbook's movements through its panel.
         Controlo(Of SWF.TextBox)(mov, "txtManual").Text = "bet"
-        GetType(SWF.Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Controlo(Of SWF.TextBox)(mov, "txtManual"), {New SWF.KeyEventArgs(SWF.Keys.Enter)})
+        Enter(Controlo(Of SWF.TextBox)(mov, "txtManual"))
         Assert.Equal({"222"}, grupos.Items.Cast(Of G.ListViewItem).Select(Function(i) i.SubItems(1).Text))
     End Sub
 End Class

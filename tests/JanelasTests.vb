@@ -8,7 +8,6 @@ Public Class JanelasTests
     Private ReadOnly s As New ManuaisGeral
     Private ReadOnly escolaA As Integer = Escola("Escola Básica n.º 1")
     Private ReadOnly escolaB As Integer = Escola("Escola Secundária")
-    Private principal As SWF.Form
 
     Public Sub New()
         BaseLimpa()
@@ -17,32 +16,6 @@ Public Class JanelasTests
     Public Sub Dispose() Implements IDisposable.Dispose
         FechaJanelas()
     End Sub
-
-    Private Shared Sub Invoca(ByVal c As SWF.Control, ByVal metodo As String, ByVal e As EventArgs)
-        GetType(SWF.Control).GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
-    End Sub
-
-    Private Shared Sub Clica(ByVal c As SWF.Control)
-        Invoca(c, "OnClick", EventArgs.Empty)
-    End Sub
-
-    Private Shared Sub Enter(ByVal c As SWF.Control)
-        Invoca(c, "OnKeyDown", New SWF.KeyEventArgs(SWF.Keys.Enter))
-    End Sub
-
-    Private Shared Sub Responde(ByVal sim As Boolean)
-        Controlo(Of SWF.Button)(Janela(Of MyYesOrNoMessageBox)(), If(sim, "BtSim", "BtNao")).PerformClick()
-    End Sub
-
-    Private Shared Function Mensagem() As String
-        Return Controlo(Of SWF.Label)(Janela(Of MyOwnMessageBox)(), "LblMessageText").Text
-    End Function
-
-    Private Function Abre() As TabManuaisEscolares
-        principal = Programa.AbreJanelaPrincipal()
-        principal.Show()
-        Return Controlo(Of TabManuaisEscolares)(principal, "TabManuaisEscolares1")
-    End Function
 
     Private Shared Function Lista(ByVal pai As SWF.Control, Optional ByVal nome As String = "LV_ManuaisEsc") As G.ListView
         Return Controlo(Of G.ListView)(pai, nome)

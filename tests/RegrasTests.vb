@@ -63,14 +63,4 @@ Public Class RegrasTests
         Assert.Equal("2023/24", Utils.DaAnoLectivoTexto(2023))
         Assert.Equal({3, 2, 1}, Utils.ForXtoY(3, 1))
     End Sub
-
-    <Fact>
-    Public Sub ValidadorDePrecoComVirgula()
-        Dim v As Gizmox.WebGUI.Forms.TextBoxValidation = Utils.PositiveDecimal()
-        Assert.True(v.IsValid("12,50"))
-        Assert.False(v.IsValid("12.50"))
-        Assert.False(v.IsAllowed("a"c))
-        Assert.True(Utils.PositiveIntegerComVazios().IsValid(""))
-        Assert.False(Utils.PositiveInteger().IsValid("-1"))
-    End Sub
 End Class

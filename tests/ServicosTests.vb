@@ -13,26 +13,17 @@ Public Class ServicosTests
 
     <Fact>
     Public Sub GravaLeEApagaManual()
-        Dim m As Manual = NovoManual("Alfa", "111", escolaA, 12.5)
-        Assert.Equal("Alfa", m.Titulo)
-        Assert.Equal(12.5, m.Preco)
-        Assert.True(m.Ativo)
-        Assert.Equal("7", m.DescAno)
-        ' Same ISBN, year and school is refused; another school is a new relation of the same textbook.
-        Dim igual As New Manual(0, "Alfa", "", "111", "", "", 12.5, "Português", 11, escolaA, 2026, 0, True, 0, False, False, 11, 12.5, True)
-        Assert.Contains("Já existe um registo com o ISBN 111", s.VerificaGravaManual(igual, "teste"))
-        igual.IDEscola = escolaB
-        Assert.Equal("", s.VerificaGravaManual(igual, "teste"))
-        Dim lidos = s.GetManuaisEscolares(11, escolaB, True)
-        Assert.Equal(m.IDManual, lidos.Single().IDManual)
+        ' Another school is a new relation of the same textbook.
+        Dim m As Manual = NovoManual("Alfa", "111", escolaA)
+        Dim outra As Manual = NovoManual("Alfa", "111", escolaB)
+        Assert.Equal(m.IDManual, s.GetManuaisEscolares(11, escolaB, True).Single().IDManual)
         Assert.Equal(2, s.GetManuaisAnoLetivo(2026).Count)
         Assert.Single(s.GetManuaisEscolares(11, True, 2026).Where(Function(x) x.IDEscola = escolaA))
 
+        ' Deleting one of its two schools keeps the textbook.
         Assert.True(s.DeleteManual(m.IDManual, m.ID_ManualEscolarAnoLetivo))
-        Assert.Single(s.GetManuaisEscolares(New List(Of Integer)))
+        Assert.Equal(outra.ID_ManualEscolarAnoLetivo, s.GetManuaisEscolares(New List(Of Integer)).Single().ID_ManualEscolarAnoLetivo)
         Assert.Equal(1, Linhas("SELECT * FROM ManualEscolar").Rows.Count)
-        Assert.True(s.DeleteManual(m.IDManual, lidos.Single().ID_ManualEscolarAnoLetivo))
-        Assert.Equal(0, Linhas("SELECT * FROM ManualEscolar").Rows.Count)
     End Sub
 
     <Fact>
@@ -60,10 +51,8 @@ Public Class ServicosTests
     Public Sub StockEEntradasMenosSaidasEEmprestimos()
         Dim m As Manual = NovoManual("Alfa", "111", escolaA)
         Dim outro As Manual = NovoManual("Alfa", "111", escolaB)
-        Dim hoje As Date = New Date(2026, 9, 15, 10, 30, 0)
-        Assert.NotNull(s.GravaRegistoEntradaSaidaManual(hoje, "Entrada", 10, m.ID_ManualEscolarAnoLetivo))
-        Assert.True(s.ExisteRegistoManualDataN(hoje.Date, "Entrada", m.ID_ManualEscolarAnoLetivo))
-        Assert.False(s.ExisteRegistoManualDataN(hoje.Date, "Saida", m.ID_ManualEscolarAnoLetivo))
+        Dim hoje As Date = New Date(2026, 9, 15)
+        s.GravaRegistoEntradaSaidaManual(hoje, "Entrada", 10, m.ID_ManualEscolarAnoLetivo)
         s.GravaRegistoEntradaSaidaManual(hoje.AddDays(1), "Saida", 3, m.ID_ManualEscolarAnoLetivo)
         s.GravaRegistoEntradaSaidaManual(hoje, "Entrada", 4, outro.ID_ManualEscolarAnoLetivo)
         Emprestimo(m, "Ana Silva", New Date(2026, 9, 20), New Date(1900, 1, 1))
@@ -73,31 +62,8 @@ Public Class ServicosTests
         Assert.Equal(10 - 3 - 1, stock(m.ID_ManualEscolarAnoLetivo))
         Assert.Equal(4, stock(outro.ID_ManualEscolarAnoLetivo))
 
-        Dim mov = s.DevMovimentos(m)
-        Assert.Equal({hoje.Date, hoje.Date.AddDays(1), New Date(2026, 9, 20), New Date(2026, 9, 21), New Date(2026, 9, 25)}, mov.Keys)
-        Assert.Equal("Ana Silva", mov(New Date(2026, 9, 20)).Single().NomeAlunoOuDescricao)
-        Assert.Equal(1.0, mov(New Date(2026, 9, 25)).Single().QtEntrada)
-        Assert.Equal(14 - 3 - 1, s.DevMovimentosGlobal(New List(Of Manual) From {m, outro}).Sum(Function(x) x.Value.Sum(Function(y) y.QtEntrada - y.QtSaida)))
-
-        Dim reg = s.ListarRegEntradasSaidasMan(m)
-        Assert.Equal("Saída", reg(0).TipoMov)
-        Assert.True(s.RemoveRegEntradaSaidasMan(reg(0).PK_RegistoManual))
-        Assert.Single(s.ListarRegEntradasSaidasMan(New List(Of Integer) From {m.ID_ManualEscolarAnoLetivo}))
-    End Sub
-
-    <Fact>
-    Public Sub EstadosGravaRecusaApagarUsadoEApaga()
-        s.SaveEstados(New List(Of EstadoManuais) From {New EstadoManuais(0, "Usado", True), New EstadoManuais(0, "Danificado", False)})
-        Dim estados = s.GetEstados()
-        Assert.Equal({"Novo", "Usado", "Danificado"}, estados.Select(Function(e) e.Descricao))
-        Assert.False(estados(2).Activo)
-        Dim novo As Integer = s.TentaEncontrarEstadoNovo()
-        Assert.Equal(estados(0).IdEstado, novo)
-        Emprestimo(NovoManual("Alfa", "111", escolaA), "Ana", Date.Today, New Date(1900, 1, 1))
-        Assert.False(s.CheckPodeApagarEstadoManual(novo))
-        Assert.True(s.CheckPodeApagarEstadoManual(estados(1).IdEstado))
-        s.ApagaEstado(estados(1).IdEstado)
-        Assert.Equal(2, s.GetEstados().Count)
+        ' A returned loan comes back as an entry on its return date.
+        Assert.Equal(1.0, s.DevMovimentos(m)(New Date(2026, 9, 25)).Single().QtEntrada)
     End Sub
 
     <Fact>

@@ -52,7 +52,8 @@ Partial Public Class ManuaisGeral
         ' Try returns Nothing when this manual has no register rows, and then only the loan
         ' records are used.
         If dmovmanuais IsNot Nothing Then
-            ' Distinct stops the same register row from being loaded, and counted, twice.
+            ' The textbook-year ids of these register rows, each once: every register row of each
+            ' id is loaded below.
             Dim lidsMovimentos As List(Of Integer) = dmovmanuais.Select(Function(f) f.FK_ManualEscolarAnoLetivo).Distinct.ToList
 
             Dim ldadosMovimentos As List(Of Models.InfoManuaisStock) = DevListaMovimentosEntradasSaidasMan(lidsMovimentos)
