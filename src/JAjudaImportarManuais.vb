@@ -9,7 +9,8 @@ Public Class JAjudaImportarManuais
 
     Public Sub PopulateForm()
 
-        Dim url = HttpContext.Current.Request.UrlReferrer.GetLeftPart(UriPartial.Path)
+        ' Without a referrer there is no folder to resolve the PDF under, and nothing is shown.
+        Dim url = If(HttpContext.Current.Request.UrlReferrer?.GetLeftPart(UriPartial.Path), "")
 
         Dim lastIndexOf = url.LastIndexOf("/")
         If lastIndexOf < 0 Then

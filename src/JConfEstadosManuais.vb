@@ -188,7 +188,7 @@ Public Class JConfEstadosManuais
         End If
 
         ' The delete and its log entry happen only when the state is not in use. Otherwise nothing
-        ' is changed.
+        ' is changed and the user is told why.
         If sManuais.CheckPodeApagarEstadoManual( _
             estado.IdEstado _
                    ) Then
@@ -212,6 +212,8 @@ Public Class JConfEstadosManuais
 
             _mLog.SaveLog("GESTÃO STOCKS APAGAR ESTADO MANUAL ESCOLAR")
 
+        Else
+            Return "O estado está a ser utilizado e não pode ser apagado!"
         End If
 
         Return ""

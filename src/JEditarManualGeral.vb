@@ -146,6 +146,7 @@ Public Class JEditarManualGeral
         If Not Me.Novo Then
             ' A record with no Fk_AnoEscolar is saved without the duplicate ISBN check.
             If dto.Fk_AnoEscolar = 0 Then
+                dto.ISBN = ISBNOriginal
                 dto.AtualizaAnoTipoEnsinoPeloCodigoAno(IdAnoLetivoNovoManual)
                 Me.sManuais.SaveManual(dto, strLogDB)
             Else
@@ -162,6 +163,7 @@ Public Class JEditarManualGeral
                         ' still reaches the log block, and the second raise below finds no
                         ' handler.
                         dto.ISBN = ISBNOriginal
+                        dto.AtualizaAnoTipoEnsinoPeloCodigoAno(IdAnoLetivoNovoManual)
                         Me.sManuais.SaveManual(dto, strLogDB)
                         Me.Close()
                         Me.Dispose()

@@ -487,15 +487,15 @@ Partial Public Class JImportarManuais
                     End If
                 Else
                     ' Rejected rows are still kept, flagged invalid, so PreencheLV paints them red
-                    ' and disables their checkbox. Every rejected row gets the price message,
-                    ' whatever made validation fail.
+                    ' and disables their checkbox. A row whose year and subject could not be read
+                    ' gets the year message alone.
                     Dim Man As New Models.Manual(0, Titulo, Editora, ISBN, Autores, "", 0, Cod, 0, IdEscola, Me.AnoLetivo, 0, True, 0, False, False, IdAno, preco, True)
                     Man.DescAno = ano
                     Man.PrecoStr = StrPreco
 
                     Man.TemCamposInvalidos = True
                     ListaMan.Add(Man)
-                    If Not ValidaLinha Then
+                    If Not ValidaLinha And ano <> "Desconhecido" Then
                         Me.ErrosImportar &= "O Manual '" & Titulo & "', tem preço " & StrPreco & " inválido" & System.Environment.NewLine
                     End If
                     If IdAno = 0 Then
@@ -504,12 +504,14 @@ Partial Public Class JImportarManuais
                 End If
 
             Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
-                ' A malformed line adds nothing to the list, but the line counter below still
-                ' advances.
+                ' A malformed line adds nothing to the list but its error, and the line counter
+                ' below still advances.
                 Debugger.Break()
+                Me.ErrosImportar &= "A linha " & ex.LineNumber & " do ficheiro não é válida" & System.Environment.NewLine
             End Try
             Me.totalLidas += 1
         End While
+        MyReader.Close()
         Me.lst = ListaMan
     End Sub
 
@@ -559,14 +561,14 @@ Partial Public Class JImportarManuais
         'Exceldatareader works with streams
         'this declares is generic so it can be either .xls or .xlsx format
         Dim excelReader As Excel.IExcelDataReader
-        ' XLSX uses the Open XML reader. Every other extension goes to the binary reader for .xls.
-        If (Ext.ToUpper = "XLSX") Then
-            excelReader = Excel.ExcelReaderFactory.CreateOpenXmlReader(stream)
-        Else
-            excelReader = Excel.ExcelReaderFactory.CreateBinaryReader(stream)
-        End If
-
         Try
+            ' XLSX uses the Open XML reader. Every other extension goes to the binary reader for .xls.
+            If (Ext.ToUpper = "XLSX") Then
+                excelReader = Excel.ExcelReaderFactory.CreateOpenXmlReader(stream)
+            Else
+                excelReader = Excel.ExcelReaderFactory.CreateBinaryReader(stream)
+            End If
+
             'treats the first rows as column names
             excelReader.IsFirstRowAsColumnNames = True
 
@@ -575,11 +577,14 @@ Partial Public Class JImportarManuais
 
             excelReader.Close()
 
-            ' Only the first worksheet is read. Any failure returns Nothing, and ImportarDeExcel
-            ' then exits leaving lst unchanged.
+            ' Only the first worksheet is read. Any failure returns Nothing, its message kept for
+            ' PreencheLV as Iniciar keeps one, and ImportarDeExcel then exits leaving lst unchanged.
             Return result.Tables(0)
         Catch ex As Exception
+            Me._ErroBarraProgresso = ex.Message.ToString & ControlChars.NewLine & ControlChars.NewLine & ex.StackTrace.ToString
             Return Nothing
+        Finally
+            stream.Close()
         End Try
     End Function
 
@@ -685,7 +690,7 @@ Partial Public Class JImportarManuais
                     Man.PrecoStr = StrPreco
                     Man.TemCamposInvalidos = True
                     ListaMan.Add(Man)
-                    If Not ValidaLinha Then
+                    If Not ValidaLinha And ano <> "Desconhecido" Then
                         Me.ErrosImportar &= "O Manual '" & Titulo & "', tem preço " & StrPreco & " inválido" & System.Environment.NewLine
                     End If
                     If IdAno = 0 Then

@@ -21,19 +21,6 @@ Public Class MyMsg
 
 #End Region
 
-#Region "YesNoQuit"
-
-    ''' <summary>
-    ''' Pending Yes/No callbacks for the Object-parameter YN overloads. There is one set per
-    ''' application domain, not one per dialog or session.
-    ''' </summary>
-    Private Shared _yes As Action(Of Object)
-    Private Shared _no As Action(Of Object)
-    Private Shared _yes_param As Object
-    Private Shared _no_param As Object
-
-#End Region
-
 #Region "Warning"
 
     Friend Shared Sub W(ByVal body As String, ByVal subject As String)
@@ -148,16 +135,10 @@ Public Class MyMsg
         YN(body, "AVISO", False, yes, yes_param, Nothing, Nothing)
     End Sub
     ''' <summary>
-    ''' Callbacks and their arguments go into Shared fields, so each call replaces whatever an
-    ''' earlier Object-parameter dialog stored. A button always runs the callback and argument from
-    ''' the latest call.
+    ''' Each button runs the callback with the argument given to this call, so every dialog keeps
+    ''' its own pair.
     ''' </summary>
     Friend Shared Sub YN(ByVal body As String, ByVal subject As String, ByVal showCloseButton As Boolean, ByVal yes As System.Action(Of Object), ByVal yes_param As Object, ByVal no As System.Action(Of Object), ByVal no_param As Object)
-
-        _yes = yes
-        _no = no
-        _yes_param = yes_param
-        _no_param = no_param
 
         Dim mmb As New MyYesOrNoMessageBox
 
@@ -165,21 +146,11 @@ Public Class MyMsg
         mmb.TituloMensagem = subject
         mmb.MostraBotaoFechar = showCloseButton
 
-        If Not yes Is Nothing Then AddHandler mmb.BotaoSimClicked, AddressOf InvokeYesMethod
-        If Not no Is Nothing Then AddHandler mmb.BotaoNaoClicked, AddressOf InvokeNoMethod
+        If Not yes Is Nothing Then AddHandler mmb.BotaoSimClicked, Sub() yes.Invoke(yes_param)
+        If Not no Is Nothing Then AddHandler mmb.BotaoNaoClicked, Sub() no.Invoke(no_param)
 
         mmb.ShowDialog()
 
-    End Sub
-    ''' <summary>
-    ''' Runs the pair stored at click time, which is not necessarily the pair given when this dialog
-    ''' opened.
-    ''' </summary>
-    Private Shared Sub InvokeYesMethod()
-        _yes.Invoke(_yes_param)
-    End Sub
-    Private Shared Sub InvokeNoMethod()
-        _no.Invoke(_no_param)
     End Sub
 
 #End Region

@@ -11,10 +11,10 @@ Public Class SubTabManuais
 
     Public Sub PopulateForm(ByVal DadosInfoJan As DadosInformativosJanela)
         Me.DadosInfoJan = DadosInfoJan
-        AddHandler Me.MenuManuaisStock.SelectedIndexChanged, AddressOf MenuManuaisStock_SelectedIndexChanged
         'GestaoStock
         If loadedEvent = False Then
-            ' Guarded so repeated PopulateForm calls subscribe RefrescarMovimentos only once.
+            ' Guarded so repeated PopulateForm calls subscribe each handler only once.
+            AddHandler Me.MenuManuaisStock.SelectedIndexChanged, AddressOf MenuManuaisStock_SelectedIndexChanged
             AddHandler Me.TabManuaisEscolares1.RefrescarMovimentosStock, AddressOf RefrescarMovimentos
             loadedEvent = True
         End If

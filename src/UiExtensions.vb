@@ -171,12 +171,11 @@ Public Module UiExtensions
 
     <Extension()>
     Function AsByteArray(ByRef stream As IO.Stream) As Byte()
-        ' Reads Length bytes from the current position; a length above Int32.MaxValue throws
-        ' OverflowException.
+        ' Reads the whole stream from its start, however many reads that takes; a length above
+        ' Int32.MaxValue throws OverflowException.
         Dim size = Convert.ToInt32(stream.Length)
-        Dim content(size - 1) As Byte
-        stream.Read(content, 0, size)
-        Return content
+        stream.Position = 0
+        Return New IO.BinaryReader(stream).ReadBytes(size)
     End Function
 
     <Extension()>

@@ -60,7 +60,7 @@ Public Class Utils
         Dim Text As String = Replace(Txt, "'", "' + chr(39) + '")
         Text = Replace(Text, """", "' + chr(34) + '")
         Text = Replace(Text, " " & vbLf, " ")
-        Text = Replace(Text, vbCrLf, "' + chr(10) + chr(13) + '")
+        Text = Replace(Text, vbCrLf, "' + chr(13) + chr(10) + '")
         Return Text
     End Function
 

@@ -770,7 +770,7 @@ Namespace Gizmox.WebGUI.Forms
                     If Not painel.Panel.Visible Then Continue For
                     Dim linhas As Integer = Math.Max(1, CInt(Math.Ceiling(painel.Panel.Height / altura)))
                     For n As Integer = 1 To linhas
-                        MyBase.Items.Insert(painel.Index + 1, New ListViewItem() With {.Espacador = True})
+                        MyBase.Items.Insert(MyBase.Items.IndexOf(painel) + 1, New ListViewItem() With {.Espacador = True})
                     Next
                 Next
                 EndUpdate()

@@ -47,6 +47,8 @@ Public Class ImportarExportarTests
                                   "8º Ano - Inglês;Beta;222;Rui;Areal;abc" & vbLf, Text.Encoding.UTF8)
         tab = Abre()
         Dim imp As JImportarManuais = Importa(csv, "btImportar")
+        ' The import let go of the file.
+        IO.File.Open(csv, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None).Close()
         Dim lidas = Linhas(imp)
         Assert.Equal({"Alfa", "Gama", "Gama", "Gama", "Beta"}, lidas.Select(Function(i) i.SubItems(4).Text))
         Assert.Equal("12,50", lidas(0).SubItems(7).Text)

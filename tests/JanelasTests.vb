@@ -37,6 +37,11 @@ Public Class JanelasTests
         Dim painel = CType(lv.Items(0), G.ListViewPanelItem).Panel
         Assert.True(painel.Visible)
         Assert.Equal(2, Lista(painel).Items.Count)
+        ' Another row's panel opens in its place.
+        lv.Items(1).Selected = True
+        Clica(lv)
+        Assert.False(painel.Visible)
+        Assert.True(CType(lv.Items(1), G.ListViewPanelItem).Panel.Visible)
 
         ' The filter rebuilds the list, and the open panel leaves the screen with its row.
         Controlo(Of SWF.TextBox)(tab, "txtProcTitulo").Text = "bet"
@@ -93,6 +98,7 @@ Public Class JanelasTests
     Public Sub AlterarPerguntaNoIsbnRepetidoEAssociaEscola()
         NovoManual("Alfa", "111", escolaA)
         NovoManual("Beta", "222", escolaA)
+        NovoManual("Gama", "333", escolaA)
         Dim tab As TabManuaisEscolares = Abre()
         Dim lv As G.ListView = Lista(tab)
         lv.Items(1).Selected = True
@@ -103,8 +109,13 @@ Public Class JanelasTests
         Responde(False)
         Assert.Equal(1, s.GetManuaisEscolares(New List(Of Integer)).FindAll(Function(x) x.ISBN = "222").Count)
         Controlo(Of SWF.Button)(ed, "btGravar").PerformClick()
-        Responde(True)
-        Assert.Equal(2, s.GetManuaisEscolares(New List(Of Integer)).FindAll(Function(x) x.ISBN = "111").Count)
+        ' A second editor asks too (another session's); the first question's Yes saves the first textbook.
+        lv.Items(2).Selected = True
+        Controlo(Of SWF.Button)(tab, "btAlterar").PerformClick()
+        Controlo(Of SWF.TextBox)(Janela(Of JEditarManualGeral)(), "txtISBN").Text = "111"
+        Controlo(Of SWF.Button)(Janela(Of JEditarManualGeral)(), "btGravar").PerformClick()
+        Controlo(Of SWF.Button)(SWF.Application.OpenForms.OfType(Of MyYesOrNoMessageBox).First(), "BtSim").PerformClick()
+        Assert.Equal({"Alfa", "Beta"}, s.GetManuaisEscolares(New List(Of Integer)).FindAll(Function(x) x.ISBN = "111").Select(Function(x) x.Titulo).OrderBy(Function(x) x))
         Assert.Contains("ISBN 111 com os dados do manual com ISBN 222", CStr(Linhas("SELECT Alteracoes FROM Log").Rows(0)(0)))
 
         ' Associate: the same textbook at another school.

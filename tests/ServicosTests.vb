@@ -20,9 +20,9 @@ Public Class ServicosTests
         Assert.Equal(2, s.GetManuaisAnoLetivo(2026).Count)
         Assert.Single(s.GetManuaisEscolares(11, True, 2026).Where(Function(x) x.IDEscola = escolaA))
 
-        ' Deleting one of its two schools keeps the textbook.
+        ' Deleting one of its two schools keeps the textbook. No id list means all textbooks.
         Assert.True(s.DeleteManual(m.IDManual, m.ID_ManualEscolarAnoLetivo))
-        Assert.Equal(outra.ID_ManualEscolarAnoLetivo, s.GetManuaisEscolares(New List(Of Integer)).Single().ID_ManualEscolarAnoLetivo)
+        Assert.Equal(outra.ID_ManualEscolarAnoLetivo, s.GetManuaisEscolares(Nothing).Single().ID_ManualEscolarAnoLetivo)
         Assert.Equal(1, Linhas("SELECT * FROM ManualEscolar").Rows.Count)
     End Sub
 
@@ -30,7 +30,7 @@ Public Class ServicosTests
     Public Sub ImportadosPorEscolaSoSecundarioGuardaProf()
         Dim m1 As New Manual(0, "Beta", "", "222", "", "", 8, "Inglês", 11, 0, 2026, 0, True, 0, False, False, 11, 8, True)
         Dim m2 As New Manual(0, "Gama", "", "333", "", "", 9, "Física", 14, 0, 2026, 0, True, 0, True, False, 14, 9, True)
-        s.SaveManuaisImportados(New List(Of Manual) From {m2, m1}, New List(Of Integer) From {escolaA, escolaB}, True, False, "teste")
+        s.SaveManuaisImportados(New List(Of Manual) From {m1, m2}, New List(Of Integer) From {escolaA, escolaB}, True, False, "teste")
         Dim todos = s.GetManuaisEscolares(New List(Of Integer))
         Assert.Equal(4, todos.Count)
         Assert.True(todos.Where(Function(x) x.ISBN = "333").All(Function(x) x.Profissional))

@@ -42,7 +42,7 @@ Namespace Services
                                                     1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16,
                                                     18, 19, 20, 21, 22, 23
                                                    }.ToList()
-            colIncluir.AddRange({42, 43, 45, 45, 47, 48, 49, 50, 51, 52, 53, 54, 55, 56, 57, 58, 59, 60, 61, 62})
+            colIncluir.AddRange({42, 43, 44, 45, 47, 48, 49, 50, 51, 52, 53, 54, 55, 56, 57, 58, 59, 60, 61, 62})
 
             anosEsc.RemoveAll(Function(x) Not colIncluir.Contains(x.Pk_NomeAnoEscolar))
 

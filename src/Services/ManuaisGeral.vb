@@ -252,16 +252,14 @@ Partial Public Class ManuaisGeral
 
         For Each t As Manual In l
             ' Only for Fk_AnoEscolarRef 14, 15 and 16 do the Profissional/Recorrente flags pass
-            ' through unchanged; any other value sets both to False.
-            If t.Fk_AnoEscolarRef <> 14 And t.Fk_AnoEscolarRef <> 15 _
-                And t.Fk_AnoEscolarRef <> 16 Then 'apenas se os anosencolares forem secundário
-                ' This reassigns the parameters themselves, so the new values carry into the
-                ' following iterations.
-                rec = False
-                prof = False
-            End If
+            ' through unchanged; any other value sets both to False on that manual alone.
             t.Profissional = prof
             t.Recorrente = rec
+            If t.Fk_AnoEscolarRef <> 14 And t.Fk_AnoEscolarRef <> 15 _
+                And t.Fk_AnoEscolarRef <> 16 Then 'apenas se os anosencolares forem secundário
+                t.Recorrente = False
+                t.Profissional = False
+            End If
             'verificar se já existe o ISBN
             Dim idManual As Integer = GetIDManual(t.ISBN, t.Fk_AnoEscolarRef)
             Dim vTem As Boolean = idManual <> 0
@@ -329,8 +327,8 @@ Partial Public Class ManuaisGeral
                                         ) _
                     .From(ManualEscolar.Schema) _
                     .InnerJoin(ManualEscolarAnoLetivo.Fk_ManualEscolarColumn, ManualEscolar.Pk_ManualEscolarColumn).BuildSqlStatement()
-        ' lids must not be Nothing here. An empty list returns every relation.
-        If lids.Count > 0 Then
+        ' Nothing or an empty list returns every relation.
+        If lids IsNot Nothing AndAlso lids.Count > 0 Then
             msg &= "WHERE " & ManualEscolarAnoLetivo.Columns.Pk_ManualEscolarAnoLetivo & " IN " & Utils.BuildIN(lids, "")
         End If
         msg &= " ORDER BY " & ManualEscolar.Columns.Titulo & " asc, " & ManualEscolar.Columns.Disciplina & " asc"
@@ -339,7 +337,7 @@ Partial Public Class ManuaisGeral
         InovarMais.Core.Extensions.Data.DataTables.UnNullify(dtManuais)
         For Each row As Data.DataRow In dtManuais.Rows
             Dim idAnoLetivo As Integer = InovarMais.Core.Extensions.Data.DataRows.Try(row, ManualEscolarAnoLetivo.Columns.Pk_ManualEscolarAnoLetivo, 0)
-            If lids.Count > 0 AndAlso Not lids.Contains(idAnoLetivo) Then : Continue For : End If
+            If lids IsNot Nothing AndAlso lids.Count > 0 AndAlso Not lids.Contains(idAnoLetivo) Then : Continue For : End If
             ' One Manual per relation row, so a textbook linked to several schools or years
             ' appears once for each.
             Dim Manual As New Manual(InovarMais.Core.Extensions.Data.DataRows.Try(row, ManualEscolar.Columns.Pk_ManualEscolar, 0) _
