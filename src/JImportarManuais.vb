@@ -467,7 +467,7 @@ Partial Public Class JImportarManuais
                 ' On a miss TryGetValue leaves IdAno at 0, and 0 is what marks the year as unknown
                 ' below.
                 DIcAnos.TryGetValue(ano, IdAno)
-                If ValidaLinha Then
+                If ValidaLinha And (IdAno > 0 Or Not rec) Then
 
                     Dim Man As New Models.Manual(0, Titulo, Editora, ISBN, Autores, "", preco, Cod, IdAno, IdEscola, Me.AnoLetivo, 0, True, 0, False, False, IdAno, preco, True)
                     Man.DescAno = ano
@@ -477,18 +477,17 @@ Partial Public Class JImportarManuais
                     Me.totalProcessadas += 1
 
 
-                    ' Regular rows with a known school year are added once. Every other valid row,
-                    ' professional or regular with an unknown year, is expanded into three copies
-                    ' for years 10 to 12.
+                    ' Regular rows, whose school year is known here, are added once. Professional rows
+                    ' are expanded into three copies for years 10 to 12.
                     If rec And IdAno > 0 Then
                         ListaMan.Add(Man)
                     Else
                         ListaMan.AddRange(Me.CriarLinhasPorAnoProfissionalRecorrente(Man, Me.rdProfissional.Checked, False))
                     End If
                 Else
-                    ' Rejected rows are still kept, flagged invalid, so PreencheLV paints them red
-                    ' and disables their checkbox. A row whose year and subject could not be read
-                    ' gets the year message alone.
+                    ' Rejected rows, and regular rows with an unknown school year, are still kept,
+                    ' flagged invalid, so PreencheLV paints them red and disables their checkbox. A
+                    ' row whose year and subject could not be read gets the year message alone.
                     Dim Man As New Models.Manual(0, Titulo, Editora, ISBN, Autores, "", 0, Cod, 0, IdEscola, Me.AnoLetivo, 0, True, 0, False, False, IdAno, preco, True)
                     Man.DescAno = ano
                     Man.PrecoStr = StrPreco
@@ -667,7 +666,7 @@ Partial Public Class JImportarManuais
                 Dim IdAno As Integer = 0
                 DIcAnos.TryGetValue(ano, IdAno)
 
-                If ValidaLinha Then
+                If ValidaLinha And (IdAno > 0 Or Not rec) Then
 
                     Dim Man As New Models.Manual(0, Titulo, Editora, ISBN, Autores, "", preco, Cod, IdAno, IdEscola, Me.AnoLetivo, 0, True, 0, False, False, IdAno, preco, True)
                     Man.DescAno = ano

@@ -50,15 +50,16 @@ Public Class ImportarExportarTests
         ' The import let go of the file.
         IO.File.Open(csv, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None).Close()
         Dim lidas = Linhas(imp)
-        Assert.Equal({"Alfa", "Gama", "Gama", "Gama", "Beta"}, lidas.Select(Function(i) i.SubItems(4).Text))
+        Assert.Equal({"Alfa", "Gama", "Beta"}, lidas.Select(Function(i) i.SubItems(4).Text))
         Assert.Equal("12,50", lidas(0).SubItems(7).Text)
-        Assert.Equal(Drawing.Color.Red, lidas(4).BackColor)
-        ' Year 13 is unknown: the row becomes the three secondary years.
-        Assert.Equal({"10", "11", "12"}, lidas.Skip(1).Take(3).Select(Function(i) i.SubItems(2).Text))
+        ' Year 13 is unknown, and Beta's price is not a number: both rows are red.
+        Assert.Equal(Drawing.Color.Red, lidas(1).BackColor)
+        Assert.Equal(Drawing.Color.Red, lidas(2).BackColor)
 
         ' The error popup, whose print sends a PDF of the errors.
         Dim erros As JErrosProgressBar = Janela(Of JErrosProgressBar)()
         Assert.Contains("O Manual 'Beta', tem preço abc inválido", Controlo(Of SWF.TextBox)(erros, "txtErros").Text)
+        Assert.Contains("O Manual 'Gama', o ano escolar 13 não é válido", Controlo(Of SWF.TextBox)(erros, "txtErros").Text)
         Controlo(Of SWF.Button)(erros, "BtImprimir").PerformClick()
         Dim pdf As Byte() = IO.File.ReadAllBytes(IO.Path.Combine(InovarMais.Core.Web.Anfitriao.PastaDownloads, "Erros.pdf"))
         Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(pdf, 0, 4))
@@ -72,13 +73,13 @@ Public Class ImportarExportarTests
         Responde(True)
 
         Dim gravados = s.GetManuaisEscolares(New List(Of Integer))
-        Assert.Equal(8, gravados.Count)
+        Assert.Equal(2, gravados.Count)
         Assert.Equal(12.5, gravados.First(Function(x) x.ISBN = "111").Preco)
-        Assert.Empty(gravados.Where(Function(x) x.ISBN = "222"))
+        Assert.Empty(gravados.Where(Function(x) x.ISBN <> "111"))
         Dim log As DataRow = Base.Linhas("SELECT * FROM Log").Rows(0)
         Assert.Equal("manuais.csv", log("NomeFicheiro"))
         Assert.Equal(IO.File.ReadAllBytes(csv), log("Ficheiro"))
-        Assert.Equal(4, Controlo(Of G.ListView)(tab, "LV_ManuaisEsc").Items.Count)
+        Assert.Equal(1, Controlo(Of G.ListView)(tab, "LV_ManuaisEsc").Items.Count)
     End Sub
 
     <Fact>
