@@ -297,7 +297,7 @@ Public Class JLstRegistoManEntradaSaida
         End If
         Dim id As Integer = 0
         ' A Tag that is not numeric leaves id at 0, which ConfirmaApagar reports as an error.
-        If IsNumeric(CType(btRem.Tag, String)) Then
+        If IsNumeric(btRem.Tag) Then
             id = Convert.ToInt32(btRem.Tag)
         End If
 

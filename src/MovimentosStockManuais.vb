@@ -3,7 +3,6 @@ Imports Gizmox.WebGUI.Forms
 Imports InovarMais.Core.Web
 Imports InovarMais.Core
 Imports InovarMais.Core.Extensions.Collections
-Imports BriteRix
 
 ''' <summary>
 ''' Screen listing textbook groups with their stock; selecting a group shows its dated movements, a

@@ -26,7 +26,7 @@ Public Class ReportingHelper
 #Region "Â - Manuais Escolares"
     Public Shared Property Reporting_GestaoStock_IdManualEscolarAnoLetivo As Integer
         Get
-            If SessionGet("Reporting_GestaoStock_IdManualEscolarAnoLetivo") Is Nothing Then Return CInt(0)
+            If SessionGet("Reporting_GestaoStock_IdManualEscolarAnoLetivo") Is Nothing Then Return 0
             Return CInt(SessionGet("Reporting_GestaoStock_IdManualEscolarAnoLetivo"))
         End Get
         Set(ByVal Value As Integer)

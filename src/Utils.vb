@@ -149,9 +149,8 @@ Public Class Utils
         Dim Mensagem_alerta As New MyOwnMessageBox
         Mensagem_alerta.TituloMensagem = Titulo
         Mensagem_alerta.ConteudoMensagem = Mensagem
-        Dim Janela As MyOwnMessageBox = Mensagem_alerta
-        Janela.PopulateForm()
-        Janela.ShowDialog()
+        Mensagem_alerta.PopulateForm()
+        Mensagem_alerta.ShowDialog()
     End Sub
     ''' <summary>
     ''' Only builds the dialog. The caller wires its events and shows it.
@@ -161,7 +160,7 @@ Public Class Utils
         dialogo.TituloMensagem = titulo
         dialogo.MostraBotaoFechar = mostraBotaoFechar
         dialogo.ConteudoMensagem = mensagem
-        Return CType(dialogo, MyYesOrNoMessageBox)
+        Return dialogo
     End Function
     Friend Shared Sub OpenPopupErrosProgressBar(ByVal Erros As String, Optional ByVal TituloJanela As String = "")
         Dim Janela As New JErrosProgressBar

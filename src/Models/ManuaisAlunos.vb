@@ -213,12 +213,7 @@ Namespace Models
             Me.NRegisto = nregisto
             Me.Data = data
             Me.Manual = manual
-            Me.Turma = Me.Turma
-            Me.IdEstado = Me.IdEstado
-            Me.Valor = Me.Valor
-            Me.Subsidio = Me.Subsidio
             Me.Devolucao = devolucao
-            Me.IdCandidatura = Me.IdCandidatura
             Me.FK_ManualEscolarAnoLetivo = idManualEscolarAnoLetivo
         End Sub
 

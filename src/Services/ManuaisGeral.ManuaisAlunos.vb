@@ -111,7 +111,7 @@ Partial Public Class ManuaisGeral
         If dtmanuaisaluno.Rows.Count > 0 Then
             ' Duplicate year-entry IDs are collapsed before the lookup, so an entry given on many
             ' rows is fetched once.
-            Dim manuais As List(Of Integer) = CType(dtmanuaisaluno.Select.Distinct(ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo), IEnumerable(Of Integer)).ToList()
+            Dim manuais As List(Of Integer) = dtmanuaisaluno.Select.Distinct(ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo).ToList()
             Dim listaManuaisAnoLetivo = GetManuaisEscolares(manuais)
             'facilmente um ciclo de 15 elementos aqui se torna um ciclo de 5 com uma consulta dentro
             'do ciclo, resultado 3 consultas pior ainda 3 ciclos com listas de 15 elementos
@@ -173,7 +173,7 @@ Partial Public Class ManuaisGeral
         .ExecuteDataSet().Tables(0)
         dtmanuaisaluno.UnNullify()
         If dtmanuaisaluno.Rows.Count > 0 Then
-            Dim manuais As List(Of Integer) = CType(dtmanuaisaluno.Select.Distinct(ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo), IEnumerable(Of Integer)).ToList()
+            Dim manuais As List(Of Integer) = dtmanuaisaluno.Select.Distinct(ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo).ToList()
             Dim listaManuaisAnoLetivo = GetManuaisEscolares(manuais)
             For Each x As DataRow In dtmanuaisaluno.Rows
                 Dim codeManual As Integer = x.Try(ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo, 0)
@@ -234,7 +234,7 @@ Partial Public Class ManuaisGeral
                                             .ExecuteDataSet().Tables(0)
         dtmanuaisaluno.UnNullify()
         If dtmanuaisaluno.Rows.Count > 0 Then
-            Dim manuais As List(Of Integer) = CType(dtmanuaisaluno.Select.Distinct(ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo), IEnumerable(Of Integer)).ToList()
+            Dim manuais As List(Of Integer) = dtmanuaisaluno.Select.Distinct(ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo).ToList()
             Dim listaManuaisAnoLetivo = GetManuaisEscolares(manuais)
             For Each x As DataRow In dtmanuaisaluno.Rows
                 Dim codeManual As Integer = x.Try(ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo, 0)
