@@ -13,9 +13,9 @@ Public Class Utils
     End Function
 
     Public Shared Function ConstroiVersaoDoPrograma(ByVal Major As Integer, ByVal Minor As Integer, ByVal ComPonto As Boolean) As String
-        Dim StrVersao As Integer
+        Dim Versao As Integer
         Dim sMinor As String
-        StrVersao = Major
+        Versao = Major
         sMinor = ""
         ' Minor is zero-padded to three digits: (4, 7, True) gives "4.007" and (4, 25, False)
         ' gives "4025". The cases cover Minor from 0 to 999.
@@ -28,7 +28,7 @@ Public Class Utils
                 sMinor = Minor
         End Select
 
-        Return StrVersao & If(ComPonto, ".", "") & sMinor
+        Return Versao & If(ComPonto, ".", "") & sMinor
     End Function
     Friend Shared Function VerificaCamposDatasTexto(ByVal Valor As String) As String
         ' VB string comparison treats Nothing as "", so Nothing also yields the "  -  -"

@@ -31,9 +31,9 @@ Partial Public Class ManuaisGeral
         If dt.Rows.Count > 0 Then
 
             'devolve todos os manuais distintos
-            Dim lanolectivo As List(Of Integer) = dt.Select.Distinct(DALSASE.ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo).ToList
+            Dim lidsmanuais As List(Of Integer) = dt.Select.Distinct(DALSASE.ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo).ToList
             'Buscar os manuais escolares que foram emprestados
-            Dim lmanuaisescolares As List(Of Manual) = GetManuaisEscolares(lanolectivo)
+            Dim lmanuaisescolares As List(Of Manual) = GetManuaisEscolares(lidsmanuais)
             For Each drow As DataRow In dt.Rows
                 Dim IdAnoLectivoManual As Integer = drow.Try(DALSASE.ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo, 0)
                 Dim manualEscolar As Manual = lmanuaisescolares.Find(Function(x) x.ID_ManualEscolarAnoLetivo = IdAnoLectivoManual)
@@ -241,14 +241,14 @@ Partial Public Class ManuaisGeral
         Dim dprecos As IDictionary(Of Integer, Double) = GetPrecosLivros(lids)
 
         For Each drow As DataRow In dt.Rows
-            Dim idaluno As Integer = drow.Try(DALSASE.ManualEscolarAluno.Columns.Pk_ManualEscolarAluno, 0)
+            Dim idalunomanual As Integer = drow.Try(DALSASE.ManualEscolarAluno.Columns.Pk_ManualEscolarAluno, 0)
             Dim idalv As Integer = drow.Try(DALSASE.ManualEscolarAluno.Columns.Fk_ManualEscolarAnoLetivo, 0)
             ' A textbook with no entry in the price dictionary is written back as 0, so it stays
             ' unpriced and is picked up again on the next run.
             Dim preco As Double = If(dprecos.ContainsKey(idalv), dprecos(idalv), 0.0)
             ' Converting a Double to text uses the current culture, which may write a decimal
             ' comma; SQL needs a point, so 12,5 becomes 12.5.
-            strSql = "UPDATE " & DALSASE.Tables.ManualEscolarAluno & " SET " & DALSASE.ManualEscolarAluno.Columns.Valor & " = " & Replace(preco, ",", ".") & " WHERE (" & DALSASE.ManualEscolarAluno.Columns.Pk_ManualEscolarAluno & " = " & idaluno & ")"
+            strSql = "UPDATE " & DALSASE.Tables.ManualEscolarAluno & " SET " & DALSASE.ManualEscolarAluno.Columns.Valor & " = " & Replace(preco, ",", ".") & " WHERE (" & DALSASE.ManualEscolarAluno.Columns.Pk_ManualEscolarAluno & " = " & idalunomanual & ")"
             SQL.X(BdItem.Ensino_Secundario, strSql)
         Next
     End Sub

@@ -168,7 +168,7 @@ Namespace Services
         ''' </summary>
         Public Function DevListaManuaisAlunoIguais(ByVal PK_ManualEscolarAnoLetivo As Int32) As List(Of ManuaisAlunos)
             Dim r = GetManuaisAlunos()
-            Dim dicRes As New List(Of ManuaisAlunos)
+            Dim LstRes As New List(Of ManuaisAlunos)
             Dim LstManIguais = ProcuraManuaisIguais(PK_ManualEscolarAnoLetivo)
 
             For i = 0 To LstManIguais.Count - 1
@@ -177,10 +177,10 @@ Namespace Services
 
                 Dim LstManAlunos = r.FindAll(Function(F) F.FK_ManualEscolarAnoLetivo = ManIgual.ID_ManualEscolarAnoLetivo)
 
-                dicRes.AddRange(LstManAlunos)
+                LstRes.AddRange(LstManAlunos)
             Next
 
-            Return dicRes
+            Return LstRes
         End Function
 
         Public Function DevDicRegistoManuaisIguais() As Dictionary(Of Integer, List(Of RegEntradaSaidaMan))

@@ -33,13 +33,13 @@ Partial Public Class ManuaisGeral
                 Dim idcandidatura As Integer = dadosmanuais.IdCandidatura
                 Dim data As DateTime = dadosmanuais.Data
                 Dim dataDevolvido As DateTime = dadosmanuais.Devolucao
-                Dim AnoLetivo As Integer = dadosmanuais.Manual.ID_ManualEscolarAnoLetivo
+                Dim IdManualEscolarAnoLetivo As Integer = dadosmanuais.Manual.ID_ManualEscolarAnoLetivo
                 Dim IDaluno As Integer = dadosmanuais.FK_Aluno
                 ' A student missing from the name lookup gets an empty name instead of an error.
                 Dim nomeAluno As String = Dic_Alunos.Try(IDaluno, "")
                 Dim isProfissional As Boolean = dadosmanuais.Manual.Profissional
                 ' The quantities start at 0 here and are set per bucket in the loop below.
-                Dim MDados As New Models.InfoManuaisStock(AnoLetivo, idcandidatura, IDaluno, nomeAluno, data, 0, 0, 0, dataDevolvido)
+                Dim MDados As New Models.InfoManuaisStock(IdManualEscolarAnoLetivo, idcandidatura, IDaluno, nomeAluno, data, 0, 0, 0, dataDevolvido)
                 ldados.Add(MDados)
             Next
         End If
@@ -158,13 +158,13 @@ Partial Public Class ManuaisGeral
         Dim Movimentos As New List(Of Models.RegEntradaSaidaMan)
         For Each dr As DataRow In dt.Rows
             Dim Pk As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Pk_RegistoManualEntradaSaida, 0)
-            Dim Letivo As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo, 0)
+            Dim FkManualEscolarAnoLetivo As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo, 0)
             ' 1900-01-01 is the default for a missing date, matching the sentinel that
             ' DevMovimentos uses.
             Dim dtMov As DateTime = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.DataMovimento, New DateTime(1900, 1, 1))
             Dim TypeMov As String = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.TipoMovimento, "")
             Dim qt As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Quantidade, 0)
-            Dim regant As New Models.RegEntradaSaidaMan(Pk, dtMov, qt, TypeMov, Letivo)
+            Dim regant As New Models.RegEntradaSaidaMan(Pk, dtMov, qt, TypeMov, FkManualEscolarAnoLetivo)
             Movimentos.Add(regant)
         Next
 
@@ -183,11 +183,11 @@ Partial Public Class ManuaisGeral
         Dim Movimentos As New List(Of Models.RegEntradaSaidaMan)
         For Each dr As DataRow In dt.Rows
             Dim Pk As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Pk_RegistoManualEntradaSaida, 0)
-            Dim Letivo As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo, 0)
+            Dim FkManualEscolarAnoLetivo As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo, 0)
             Dim dtMov As DateTime = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.DataMovimento, New DateTime(1900, 1, 1))
             Dim TypeMov As String = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.TipoMovimento, "")
             Dim qt As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Quantidade, 0)
-            Dim regant As New Models.RegEntradaSaidaMan(Pk, dtMov, qt, TypeMov, Letivo)
+            Dim regant As New Models.RegEntradaSaidaMan(Pk, dtMov, qt, TypeMov, FkManualEscolarAnoLetivo)
             Movimentos.Add(regant)
         Next
 
@@ -216,11 +216,11 @@ Partial Public Class ManuaisGeral
         Dim dt As DataTable = SQL.Q([Shared].BdItem.SaseLight, strSql)
         For Each dr As DataRow In dt.Rows
             Dim Pk As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Pk_RegistoManualEntradaSaida, 0)
-            Dim Letivo As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo, 0)
+            Dim FkManualEscolarAnoLetivo As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Fk_ManualEscolarAnoLetivo, 0)
             Dim dtMov As DateTime = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.DataMovimento, New DateTime(1900, 1, 1))
             Dim TypeMov As String = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.TipoMovimento, "")
             Dim qt As Integer = dr.Try(DALSASE.RegistoManualEntradaSaida.Columns.Quantidade, 0)
-            Dim regant As New Models.RegEntradaSaidaMan(Pk, dtMov, qt, TypeMov, Letivo)
+            Dim regant As New Models.RegEntradaSaidaMan(Pk, dtMov, qt, TypeMov, FkManualEscolarAnoLetivo)
             Movimentos.Add(regant)
         Next
         Return Movimentos
