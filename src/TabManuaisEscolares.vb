@@ -246,7 +246,7 @@ Public Class TabManuaisEscolares
     Private Sub AddRow(ByVal r As ManuaisAgrupados.InfoGrupo, ByVal MostrarStock As Boolean)
         Dim rowColor As Color = If(LV_ManuaisEsc.Items.Count Mod 2 = 0, Color.White, Color.FromArgb(240, 240, 240))
 
-        Dim objListView As New Gizmox.WebGUI.Forms.ListViewItem(New String() {})
+        Dim objListViewItem As New Gizmox.WebGUI.Forms.ListViewItem(New String() {})
 
 
         Dim DescEscola As String = DicEscolas.Try(r.LinhaPrincipal.IDEscola, "")
@@ -265,25 +265,25 @@ Public Class TabManuaisEscolares
 
         ' Expande and EditarLinhaPrincipal look for a GrupoManuaisControl on the item, so every
         ' row must be created with its panel here.
-        objListView = LV_ManuaisEsc.Items.Add(PanelItem, r.LinhaPrincipal.Titulo)
+        objListViewItem = LV_ManuaisEsc.Items.Add(PanelItem, r.LinhaPrincipal.Titulo)
         ' Sub-item order must follow the columns after Titulo: Disciplina, ISBN, Ano, Stock.
         ' cVazio gets no value.
-        objListView.SubItems.AddRange(New String() {r.LinhaPrincipal.Disciplina, r.LinhaPrincipal.ISBN, DescAno, r.GetTotalStock})
+        objListViewItem.SubItems.AddRange(New String() {r.LinhaPrincipal.Disciplina, r.LinhaPrincipal.ISBN, DescAno, r.GetTotalStock})
 
-        objListView.ToolTipText = r.LinhaPrincipal.Titulo & vbCrLf & r.LinhaPrincipal.Disciplina & InfoAnos
+        objListViewItem.ToolTipText = r.LinhaPrincipal.Titulo & vbCrLf & r.LinhaPrincipal.Disciplina & InfoAnos
 
         PanelItem.PopulateForm(Me, DadosInfoJan, r.LinhaPrincipal.IDManual, r.ListaManuais, DicEscolas, DicAnosEscolares, MostrarStock, True)
         ' The click, edit and re-expand code reads the group's main Manual back from Tag.
-        objListView.Tag = r.LinhaPrincipal
+        objListViewItem.Tag = r.LinhaPrincipal
 
 
-        objListView.BackColor = rowColor
+        objListViewItem.BackColor = rowColor
 
 
-        objListView.ForeColor = Color.DimGray
-        objListView.Font = New Font(Me.Font, FontStyle.Regular)
+        objListViewItem.ForeColor = Color.DimGray
+        objListViewItem.Font = New Font(Me.Font, FontStyle.Regular)
 
-        objListView.Update()
+        objListViewItem.Update()
     End Sub
 
     Private Function FormatCombo(ByVal icolor As Color, ByVal DT As DataTable) As ComboBox
@@ -420,7 +420,7 @@ Public Class TabManuaisEscolares
     ''' <summary>
     ''' Handles btEstados and opens the state configuration. The list is not reloaded afterwards.
     ''' </summary>
-    Private Sub btRefrescar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btEstados.Click
+    Private Sub btEstados_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btEstados.Click
         Dim ProcEstados As New JConfEstadosManuais
         ProcEstados.PopulateForm(DadosInfoJan.AnoLetivo, DadosInfoJan.AnoEconomico, DadosInfoJan.IP, DadosInfoJan.Username)
         ProcEstados.ShowDialog()
@@ -442,14 +442,14 @@ Public Class TabManuaisEscolares
 
     ''' <summary>
     ''' Both search texts are upper-cased, and the checkbox value is passed as is to
-    ''' MostrarInativos.
+    ''' MostrarAtivos.
     ''' </summary>
     Private Function FiltrarManuais() As List(Of ManuaisAgrupados.InfoGrupo)
         Dim Titulo As String = txtProcTitulo.Text.ToUpper
         Dim Disciplina As String = txtProcDisciplina.Text.ToUpper
 
-        Dim MostrarInativos As Boolean = chkAtivos.Checked
-        Return GrupoManuais.Filtrar(Titulo, Disciplina, MostrarInativos)
+        Dim MostrarAtivos As Boolean = chkAtivos.Checked
+        Return GrupoManuais.Filtrar(Titulo, Disciplina, MostrarAtivos)
     End Function
 
 
