@@ -215,18 +215,17 @@ Public Class MovimentosStockManuais
     ''' again just hides it, because the IDs match.
     ''' </summary>
     Sub Expande(selectedlvItem As ListViewItem, Man As Models.Manual)
-        Dim TxtOrigem As GrupoManuaisControlMovimentos = UiExtensions.TryCastObjectPanelTo(Of GrupoManuaisControlMovimentos)(selectedlvItem)
-        If TxtOrigem Is Nothing Then Exit Sub
-        TxtOrigem.Visible = Not TxtOrigem.Visible
+        Dim Painel As GrupoManuaisControlMovimentos = UiExtensions.TryCastObjectPanelTo(Of GrupoManuaisControlMovimentos)(selectedlvItem)
+        If Painel Is Nothing Then Exit Sub
+        Painel.Visible = Not Painel.Visible
         ' A hidden group loses its inner selection, so reopening it does not show a stale choice.
-        If Not TxtOrigem.Visible Then TxtOrigem.LV_ManuaisEsc.SelectedItem = Nothing
+        If Not Painel.Visible Then Painel.LV_ManuaisEsc.SelectedItem = Nothing
         If Not GrupoAberto Is Nothing Then
-            If GrupoAberto.ID <> TxtOrigem.ID Then
+            If GrupoAberto.ID <> Painel.ID Then
                 GrupoAberto.Visible = False
             End If
         End If
-        GrupoAberto = TxtOrigem
-        Return
+        GrupoAberto = Painel
     End Sub
 #End Region
 
@@ -336,7 +335,7 @@ Public Class MovimentosStockManuais
 
     Private Sub FillComboDisciplinas()
         Dim Dt As New DataTable
-        Dim Ano As String
+        Dim Disc As String
         Dt.Columns.Add("ID", GetType(String))
         Dt.Columns.Add("Valor", GetType(String))
         With Dt.Rows
@@ -345,8 +344,8 @@ Public Class MovimentosStockManuais
             Dim Lista As List(Of String) = (From x In LTManuais Select x.Disciplina).Distinct.ToList
 
             Lista = (From x In Lista Order By x).ToList
-            For Each Ano In Lista
-                .Add(New String() {Ano, Ano})
+            For Each Disc In Lista
+                .Add(New String() {Disc, Disc})
             Next
         End With
 
