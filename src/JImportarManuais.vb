@@ -253,15 +253,15 @@ Partial Public Class JImportarManuais
 
     Private Sub OpenFileDialog1_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
         Dim FileName As String = Me.OpenFileDialog1.File.OriginalFileName
-        Dim test() As String = FileName.Split("."c)
+        Dim PartesNome() As String = FileName.Split("."c)
         Dim Extension As String = CStr(Me.OpenFileDialog1.Tag)
         ' A name with no dot has no extension and is rejected.
-        If test.Length < 2 Then
+        If PartesNome.Length < 2 Then
             MyMsg.W("São permitidos apenas Ficheiros do tipo " & Extension)
             Exit Sub
         End If
 
-        Dim extFile As String = test(test.Length - 1).ToUpper
+        Dim extFile As String = PartesNome(PartesNome.Length - 1).ToUpper
 
         ' Each check applies only to the button that opened the dialog.
         If extFile <> "CSV" And Extension = "CSV" Then
@@ -288,10 +288,10 @@ Partial Public Class JImportarManuais
 
             Dim Extension As String = ""
             Dim FileName As String = Me.OpenFileDialog1.File.OriginalFileName
-            Dim test() As String = FileName.Split("."c)
+            Dim PartesNome() As String = FileName.Split("."c)
             ' The reader is chosen from the file extension, not from the button Tag. Anything that
             ' is not CSV goes to the Excel path.
-            Extension = test(test.Length - 1).ToUpper
+            Extension = PartesNome(PartesNome.Length - 1).ToUpper
             If Extension = "CSV" Then
                 Me.ImportarManuaisCSV()
             Else
@@ -595,9 +595,9 @@ Partial Public Class JImportarManuais
 
         Dim File As String = Me.OpenFileDialog1.FileName
         Dim FileName As String = Me.OpenFileDialog1.File.OriginalFileName
-        Dim test() As String = FileName.Split("."c)
-        If test.Length < 2 Then Exit Sub
-        Dim Extension As String = test(test.Length - 1).ToUpper
+        Dim PartesNome() As String = FileName.Split("."c)
+        If PartesNome.Length < 2 Then Exit Sub
+        Dim Extension As String = PartesNome(PartesNome.Length - 1).ToUpper
         Dim DT As DataTable = Me.LerExcel(File, Extension)
         If DT Is Nothing Then Exit Sub
 
